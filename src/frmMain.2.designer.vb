@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents tlpFunkKeys As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents fbdDir As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents mnuCmd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ВыделениеToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelAllFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelOnlyAssm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ilConsRefs As System.Windows.Forms.ImageList
+    Friend WithEvents lblFileRename As System.Windows.Forms.Label
+    Friend WithEvents lblFileMakeDir As System.Windows.Forms.Label
+    Friend WithEvents lblAltF4 As System.Windows.Forms.Label
+    Friend WithEvents lblSepa4 As System.Windows.Forms.Label
+    Friend WithEvents lblFileCopy As System.Windows.Forms.Label
+    Friend WithEvents lblFileMove As System.Windows.Forms.Label
+    Friend WithEvents lblSepa3 As System.Windows.Forms.Label
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFile As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents popupFileRename As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileMove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileMakeDir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSetts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileNameToPnum As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFilePnumToName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCmdRefresh As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents mnuPjCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSepa1 As System.Windows.Forms.Label
+    Friend WithEvents lblSepa2 As System.Windows.Forms.Label
+    Friend WithEvents mnuProjF5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileRename As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileMove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileMakeDir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileNameToPnum As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileSepaRef As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainerVertical As System.Windows.Forms.SplitContainer
+    Friend WithEvents tlpBottom As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents fsw As System.IO.FileSystemWatcher
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents SplitContainerTop As System.Windows.Forms.SplitContainer
+    Friend WithEvents TableLayoutPanelTop As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lvCons As System.Windows.Forms.ListView
+End Class

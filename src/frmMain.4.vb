@@ -1,0 +1,887 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.IO
+Imports System.Text
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Private Sub FindFilesAndRefs()
+
+        ' files find for ListViews content
+        ' ================================
+        mbLoad = True
+        mbFindWasExec = False
+        Dim i As Integer
+
+        ' clearing the ListViews content
+        '
+        With lvCons
+            .Columns(0).Text = CONS_S1
+            With .Items
+                .Clear()
+                .Add("Загрузка списка файлов ...")
+            End With
+        End With
+        With lvRefs
+            .Columns(0).Text = REFS_S1
+            With .Items
+                .Clear()
+                .Add("Загрузка списка файлов ...")
+            End With
+        End With
+
+        ' The form is repainted so the loading text shows before the long search blocks the UI
+        ' thread.
+        Refresh()
+
+        ' get files list
+        '
+        Dim arrLstFiles() As String = TeldenexFilesList("")
+        If ArrayIsEmpty(arrLstFiles) Then
+            lvCons.Items(0).Text = "Поиск файлов SolidWorks ..."
+            lvRefs.Items(0).Text = "Поиск файлов SolidWorks ..."
+            Refresh()
+            ' When the stored list yields nothing, the tree is scanned directly; the mask filter
+            ' below then keeps only SolidWorks types under gsProjectsPath.
+            arrLstFiles = DirectoryGetFiles(gsProjectsPath & "\", "*.sld???", SearchOption.AllDirectories)
+        End If
+
+        ' if files list is empty
+        '
+        If ArrayIsEmpty(arrLstFiles) Then
+            MessExcl(FILES_NOT_FOUND, MessageBoxButtons.OK)
+            lvCons.Items.Clear()
+            lvRefs.Items.Clear()
+            ' An empty result still ends with mbFindWasExec set to True at PathEndPoint.
+            GoTo PathEndPoint
+        End If
+
+        ' there were files in the list
+        ' --------------------------------------
+        Dim iEnd As Integer = -1
+        ' The array is sized to the whole list and trimmed once the number of matches is known.
+        ReDim mArrSwFiles(arrLstFiles.GetUpperBound(0))
+        Dim arrProjectsPaths() As String
+
+        Try
+
+            ' search SolidWorks files
+            '
+
+            Dim SearchMask As String = gsProjectsPath & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+            Dim file As String
+
+            For Each file In arrLstFiles
+                ' The bracket classes make the extension match case-insensitive; files outside
+                ' gsProjectsPath never match because the mask starts with it.
+                If file Like SearchMask Then
+                    iEnd += 1
+                    mArrSwFiles(iEnd) = file
+                End If
+            Next
+
+            mProjectsPaths = Directory.GetDirectories(gsProjectsPath, "*", SearchOption.TopDirectoryOnly)
+            Dim iEndProjects As Integer = mProjectsPaths.GetUpperBound(0)
+            ReDim arrProjectsPaths(iEndProjects)
+            For i = 0 To iEndProjects
+                arrProjectsPaths(i) = Path.GetFileName(mProjectsPaths(i))
+            Next
+
+            cbPjL.Items.Clear()
+            cbPjR.Items.Clear()
+            Dim project As String
+            cbPjR.BeginUpdate()
+            cbPjL.BeginUpdate()
+            For Each project In arrProjectsPaths
+                ' In a single-line If both statements after Then belong to the condition, so the
+                ' two combo boxes always receive the same entries.
+                If Not project Is Nothing Then cbPjL.Items.Add(project) : cbPjR.Items.Add(project)
+            Next
+            cbPjR.EndUpdate()
+            cbPjL.EndUpdate()
+
+            ' array mArrSwFiles truncation
+            '
+            If iEnd > -1 Then ReDim Preserve mArrSwFiles(iEnd)
+
+        Catch ex As Exception
+        End Try
+        lvCons.Items(0).Text = "Найдено файлов SolidWorks — " & (iEnd + 1).ToString
+        lvRefs.Items(0).Text = "Найдено файлов SolidWorks — " & (iEnd + 1).ToString
+        Refresh()
+
+        ' With sorting off, added rows keep their order, so the progress rows stay at indices 1
+        ' and 2 under the header row.
+        lvCons.Sorting = SortOrder.None
+        lvRefs.Sorting = SortOrder.None
+
+        Dim con1 As ListViewItem = lvCons.Items.Add("Поиск контейнеров ... ")
+        Dim con2 As ListViewItem = lvCons.Items.Add("Время поиска      ")
+
+        Dim ref1 As ListViewItem = lvRefs.Items.Add("Поиск ссылок ... ")
+        Dim ref2 As ListViewItem = lvRefs.Items.Add("Время поиска      ")
+
+        Dim logErrors As New StringBuilder
+
+        Refresh()
+
+        ' The list is sorted case-insensitively in the current culture before the search; copied
+        ' files are inserted with the same comparer.
+        Array.Sort(mArrSwFiles, StringComparer.CurrentCultureIgnoreCase)
+        FindReferences(mArrSwFiles, mArrSwPnums, mArrSwCons, mArrSwRefs, con1, con2, ref1, ref2, logErrors)
+        ' If the application is closing, the rest of the load is skipped.
+        If AppExit() Then GoTo PathEndPoint
+
+        If mbShowSearchReport Then
+            If logErrors.Length > 0 Then
+                MessExcl("Нет возможности получить данные из файлов:" & vbNewLine & logErrors.ToString, MessageBoxButtons.OK)
+            End If
+        End If
+
+        mbLoad = False
+        mbFindWasExec = True
+
+        mnuCmdRefresh_Click(Nothing, Nothing)
+        If AppExit() Then GoTo PathEndPoint
+
+        Cursor = Cursors.WaitCursor
+
+        FillingListViewUsingAndRefs()
+
+PathEndPoint:
+
+        ' Every exit, including the early ones, passes here, so the cursor and both flags always
+        ' end in the same state.
+        Cursor = Cursors.Default
+        mbLoad = False
+        mbFindWasExec = True
+
+    End Sub
+
+    Private Sub mnuFile_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile.DropDownOpening
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then
+            FileSubMenusEnabled(lvFocus)
+        End If
+    End Sub
+
+    Private Sub popupFile_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles popupFile.Opening
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then
+            FileSubMenusEnabled(lvFocus)
+        End If
+    End Sub
+
+    Private Sub mnuFileOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+    mnuFileOpen.Click, mnuFileOpenUsing.Click, mnuFileOpenRefer.Click, popupFileOpen.Click, popupFileOpenUsing.Click, popupFileOpenRefer.Click
+
+        ' Tag holds the path to open. The call is late-bound under Option Strict Off, and a
+        ' Nothing Tag throws on ToString.
+        ProcessStart(sender.Tag.ToString)
+    End Sub
+
+    Private Sub mnuFileOpenFold_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileOpenFold.Click, popupFileOpenFold.Click
+
+        Dim cmnu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+        ExplorerOpen(cmnu.Tag)
+    End Sub
+
+    Private Sub mnuFileShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+    mnuFileShowUsing.Click, popupFileShowUsing.Click, mnuFileShowRefer.Click, popupFileShowRefer.Click, mnuFileShow.Click, popupFileShow.Click
+
+        Dim lv As ListView = Nothing
+        With lvL
+            ' The panel with HideSelection set is taken; if neither panel has it set, lv stays
+            ' Nothing and the lines below fail.
+            If .HideSelection Then
+                lv = lvL
+            Else
+                If lvR.HideSelection Then lv = lvR
+            End If
+        End With
+        Dim sBrowse As String = sender.Tag
+        Dim sBrowseDir As String = Path.GetDirectoryName(sBrowse)
+        GoToDirectory(lv, sBrowseDir, False)
+        ' Panel items are keyed by their full path, so Find locates the file by key.
+        Dim lvis() As ListViewItem = lv.Items.Find(sBrowse, False)
+        If (Not lvis Is Nothing) AndAlso (lvis.Length > 0) Then
+            With lvis(0)
+                .EnsureVisible()
+                .Focused = True
+                .Font = New Font(.Font, FontStyle.Bold)
+            End With
+        End If
+    End Sub
+
+    ' rename file in the project
+
+    Private Function ReplaceContinue() As Boolean
+        With chkShowSldasm
+            ' Rename and move go ahead without a question only when all six display check boxes
+            ' are on; otherwise the user must confirm.
+            ReplaceContinue = .Checked
+        End With
+        If ReplaceContinue Then ReplaceContinue = chkShowSldasmOLE.Checked
+        If ReplaceContinue Then ReplaceContinue = chkShowSldprtOLE.Checked
+        If ReplaceContinue Then ReplaceContinue = chkShowSldprtSldprt.Checked
+        If ReplaceContinue Then ReplaceContinue = chkShowSldprtSldasm.Checked
+        If ReplaceContinue Then ReplaceContinue = chkShowSlddrw.Checked
+        If Not ReplaceContinue Then ReplaceContinue = (MessExcl(ATTENSION, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes)
+    End Function
+
+    Private Sub mnuFileRename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileRename.Click, popupFileRename.Click
+
+        If Not ReplaceContinue() Then Exit Sub
+
+        Dim lvFocus As ListView = Nothing
+
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+
+        Dim box As Boolean = ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther)
+        If Not box Then Exit Sub
+
+        Dim entryName1 As String = InputEntryName(INPUT_FILE_NAME, projsPath)
+
+        ' An empty name means the dialog was cancelled; the same name, ignoring case, means there
+        ' is nothing to change.
+        If entryName1.Length = 0 Then Exit Sub
+        If entryName1.Equals(projsPath, StringComparison.CurrentCultureIgnoreCase) Then Exit Sub
+
+        ' The flag and the disabled check boxes cover the whole move or rename and are restored
+        ' right after it.
+        mbMoveRename = True
+        Cursor = Cursors.WaitCursor
+        Refresh()
+        CheckBoxesConsRefsEnabled(False)
+        MoveRenameEntries(lvFocus, entryName1, Nothing)
+        mbMoveRename = False
+        Cursor = Cursors.Default
+        CheckBoxesConsRefsEnabled(True)
+    End Sub
+
+    ' copy file into project
+
+    Private Sub mnuFileCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileCopy.Click, popupFileCopy.Click
+
+        Dim prjs_path2 As String = String.Empty
+        Dim prjs_path_named As String
+        Dim prjs_path3 As String = String.Empty
+        Dim prjs_path_new As String = String.Empty
+        Dim lv1 As ListView = Nothing
+        Dim lv2 As ListView = Nothing
+
+        Dim box As Boolean = ListViewFocused(lv1, prjs_path2, lv2, prjs_path3)
+        If Not box Then Exit Sub
+
+        Dim prjs_titl_new As String = InputEntryName(INPUT_FILE_NAME, prjs_path2)
+        If prjs_titl_new.Length = 0 Then Exit Sub
+
+        ' The target folder is the Name of the first item of the other panel; PathCombine treats
+        ' it as a directory.
+        Dim prjs_dir_new As String = lv2.Items(0).Name
+        ' The new name keeps the extension of the source file. For example, "A1" typed for a
+        ' source "x.sldprt" gives "A1.sldprt" in prjs_dir_new.
+        prjs_path_named = prjs_titl_new & Path.GetExtension(prjs_path3)
+        prjs_path_new = PathCombine(prjs_dir_new, prjs_path_named)
+
+        ' The copy is refused when the target already exists, so an existing file is never
+        ' overwritten.
+        If FileExists(prjs_path_new, False) Then
+            MessExcl("Файл с именем" & vbNewLine & prjs_titl_new & vbNewLine & "уже существует", MessageBoxButtons.OK)
+            Exit Sub
+        End If
+
+        mbCopy = True
+        Cursor = Cursors.WaitCursor
+        Refresh()
+
+        CheckBoxesConsRefsEnabled(False)
+
+        If Not FileCopy(prjs_path3, prjs_path_new, False) Then
+            MessExcl("Файл не скопирован в папку" & vbNewLine & _
+                     prjs_dir_new & vbNewLine & _
+                     "Провертье права доступа.", MessageBoxButtons.OK)
+        Else
+
+            ' file was copied into other folder
+            '
+
+            ' update mArrSwFiles and mArrSwPnums arrays
+            '
+            Dim sPart_number As String = PartNumberFromSwFiles(prjs_path3)
+            ' mArrSwFiles and mArrSwPnums are parallel arrays. Both grow by one here, and the
+            ' two-array Array.Sort reorders the part numbers together with the paths, so index k
+            ' of each still belongs to the same file.
+            ReDim Preserve mArrSwFiles(mArrSwFiles.GetUpperBound(0) + 1)
+            mArrSwFiles(mArrSwFiles.GetUpperBound(0)) = prjs_path_new
+            ReDim Preserve mArrSwPnums(mArrSwPnums.GetUpperBound(0) + 1)
+            mArrSwPnums(mArrSwPnums.GetUpperBound(0)) = sPart_number
+            ' This is the same comparer used when the list is first loaded, so the array order
+            ' stays consistent for later lookups.
+            Array.Sort(mArrSwFiles, mArrSwPnums, StringComparer.CurrentCultureIgnoreCase)
+
+            ' update containers and references arrays
+            '
+            UpdateArraysConsRefs(prjs_path3, prjs_path_new, "", "", True)
+
+            ' update files list
+            '
+            Dim sDateSizePath As String = DateSizePath(prjs_path3)
+            UpdateArrayFilesListNew(sDateSizePath, String.Empty, String.Empty, String.Empty, prjs_path_new)
+            FileWriteProjectsPathTXT()
+
+            ' messaging in the log file
+            '
+            FileLogAppend("Копирование файла  " & prjs_path3 & "  ==>  " & prjs_path_new)
+
+            ' fill in refreshed lists
+            '
+            Dim item_index1 As Integer = lv2.TopItem.Index
+            Dim lvTmp As ListView
+            If lvL.Items(0).Name.Equals(lvR.Items(0).Name, StringComparison.CurrentCultureIgnoreCase) Then
+                Dim item_index2 As Integer = lv1.TopItem.Index
+                FillingPanels(prjs_dir_new, lvL, prjs_dir_new, lvR)
+                lvTmp = lv1
+                With lvTmp
+                    .Items(lv1.Items.Count - 1).EnsureVisible()
+                    ' The other panel shows the same folder and was refilled as well, so its
+                    ' scroll position is restored in the same way.
+                    .Items(item_index2).EnsureVisible()
+                End With
+                lvTmp = Nothing
+            Else
+                FillingPanels(prjs_dir_new, lv2, String.Empty, Nothing)
+            End If
+
+            lvTmp = lv2
+            With lvTmp
+                .Items(lv2.Items.Count - 1).EnsureVisible()
+                ' Scrolling to the last item first and then to the saved top item brings that item
+                ' back to the top of the view after refilling, not just somewhere inside it.
+                .Items(item_index1).EnsureVisible()
+                ' Items are keyed by full path, so the new copy is found by its path.
+                If prjs_path_new.Length > 0 Then
+                    .Items(prjs_path_new).Focused = True
+                    .Items(prjs_path_new).Selected = True
+                End If
+                .Select()
+            End With
+            lvTmp = Nothing
+
+            Refresh()
+
+        End If
+
+        mbCopy = False
+        Cursor = Cursors.Default
+
+        CheckBoxesConsRefsEnabled(True)
+
+    End Sub
+
+    ' move file from one project to other
+    ' without renaming
+
+    Private Sub mnuFileMove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileMove.Click, popupFileMove.Click, mnuFileMoveRequest.Click, popupFileMoveRequest.Click
+
+        If Not ReplaceContinue() Then Exit Sub
+
+        Dim lv1 As ListView = Nothing
+        Dim lv2 As ListView = Nothing
+
+        Dim tmp1 As String = String.Empty
+        Dim prjs_path1 As String = String.Empty
+        Dim box As Boolean = ListViewFocused(lv1, prjs_path1, lv2, tmp1)
+        If Not box Then Exit Sub
+
+        Dim entryName1 As String = prjs_path1
+        If sender Is mnuFileMoveRequest Or sender Is popupFileMoveRequest Then
+            entryName1 = InputEntryName(INPUT_FILE_NAME_AFTER_MOVE, prjs_path1)
+        End If
+        If entryName1.Length = 0 Then Exit Sub
+
+        mbMoveRename = True
+
+        Cursor = Cursors.WaitCursor
+        CheckBoxesConsRefsEnabled(False)
+        MoveRenameEntries(lv1, entryName1, lv2)
+
+        mbMoveRename = False
+
+        Cursor = Cursors.Default
+        CheckBoxesConsRefsEnabled(True)
+    End Sub
+
+    ' make directory in the project
+
+    Private Sub mnuFileMakeDir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileMakeDir.Click, popupFileMakeDir.Click
+
+        mbMakeDirectory = True
+        CheckBoxesConsRefsEnabled(False)
+        MakeDirectory()
+        mbMakeDirectory = False
+        CheckBoxesConsRefsEnabled(True)
+    End Sub
+
+    ' delete file or directory
+
+    Private Sub mnuFileDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileDelete.Click, popupFileDelete.Click
+
+        Dim projsPath As String = String.Empty
+        Dim lvFocus As ListView = Nothing
+        Dim projsPathFocus As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        If Not ListViewFocused(lvFocus, projsPathFocus, lvOther, projsPath) Then Exit Sub
+
+        Cursor = Cursors.WaitCursor
+        CheckBoxesConsRefsEnabled(False)
+
+        Dim arrDeletedFiles() As String = Nothing
+
+        If FileExists(projsPath, False) Then
+            ' If the user declines or deletion fails, no arrays, lists or logs are touched.
+            If Not FileDelete(projsPath, True, gbRequestToDelete) Then GoTo PathEndPoint
+            ReDim arrDeletedFiles(0)
+            arrDeletedFiles(0) = projsPath
+        Else
+            ' Directory contents are collected before the directory is deleted, because they can
+            ' no longer be listed afterwards.
+            arrDeletedFiles = Directory.GetFiles(projsPath, "*.i??", SearchOption.AllDirectories)
+            If Not DirectoryDelete(projsPath, True, True, gbRequestToDelete) Then GoTo PathEndPoint
+        End If
+
+        If ArrayIsEmpty(arrDeletedFiles) Then GoTo PathListsUpdate
+
+        Dim bFileDeleted As Boolean = False
+        Dim i As Integer
+        For i = 0 To arrDeletedFiles.GetUpperBound(0)
+            If arrDeletedFiles(i) Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
+
+                UpdateArraySwFiles(arrDeletedFiles(i), String.Empty)
+                UpdateArraysConsRefs(arrDeletedFiles(i), String.Empty, String.Empty, String.Empty, False)
+
+                Dim sDateSizePath As String = DateSizePath(arrDeletedFiles(i))
+                UpdateArrayFilesListNew(sDateSizePath, String.Empty, String.Empty, String.Empty, String.Empty)
+
+                If Not bFileDeleted Then bFileDeleted = True
+
+            End If
+        Next
+        ' The files list is written and the log appended only once, and only when at least one
+        ' SolidWorks file was among the deleted entries.
+        If bFileDeleted Then
+            FileWriteProjectsPathTXT()
+            FileLogAppend("Удаление файла  " & projsPath)
+        End If
+
+PathListsUpdate:
+
+        Dim lvFocus2 As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        projsPathFocus = String.Empty
+        ListViewFocused(lvFocus, projsPathFocus, lvFocus2, projsPathOther)
+
+        ' remove the deleted files from the list
+        '
+        With lvFocus
+            Dim focusedItemIndex As Integer = .FocusedItem.Index
+            ' A panel holding only its first item is left as is.
+            If (.Items.Count = 1) And (focusedItemIndex = 0) Then
+
+            Else
+                projsPath = .FocusedItem.Name
+                .FocusedItem.Remove()
+
+                ' When the removed item was the last one, focus moves back one. For example, with
+                ' 5 items and index 4 removed, 4 remain and index 3 gets focus.
+                If focusedItemIndex > .Items.Count - 1 Then focusedItemIndex = focusedItemIndex - 1
+                With .Items(focusedItemIndex)
+                    .Focused = True
+                    .Selected = True
+                End With
+            End If
+        End With
+
+        If Not (lvFocus2 Is Nothing) Then
+            ' If both panels show the same folder, the entry is removed from the other panel as
+            ' well, by its path key.
+            If lvFocus.Items(0).Name = lvFocus2.Items(0).Name Then
+                lvFocus2.Items(projsPath).Remove()
+            End If
+        End If
+
+        Dim item As ListViewItem
+        ' The used or unused column is recomputed for every row, because the deleted file may have
+        ' been the only user of some of them.
+        For Each item In lvFocus.Items
+            item.SubItems(6).Text = UsedOrUnused(item.Name)
+        Next
+        If Not (lvFocus2 Is Nothing) Then
+            For Each item In lvFocus2.Items
+                item.SubItems(6).Text = UsedOrUnused(item.Name)
+            Next
+        End If
+
+PathEndPoint:
+        Cursor = Cursors.Default
+        CheckBoxesConsRefsEnabled(True)
+    End Sub
+
+    Private Sub mnuFileCopyPath_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileCopyPath.Click, popupFileCopyPath.Click
+        Try
+            ' Clipboard calls can throw when another process holds the clipboard; any failure here
+            ' is ignored.
+            Clipboard.Clear()
+            Clipboard.SetText(sender.Tag)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub mnuFileNameToPnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileNameToPnum.Click, popupFileNameToPnum.Click
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+
+        SetPartsNumbers(lvFocus, Nothing)
+        ListViewItemSelect(lvFocus)
+    End Sub
+
+    Private Sub mnuFilePnumToName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFilePnumToName.Click, popupFilePnumToName.Click
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+
+        Dim prjs_pathListName As String = FileNameFromPartNumber(lvFocus)
+
+        MoveRenameEntries(lvFocus, prjs_pathListName, Nothing)
+    End Sub
+
+    Private Sub mnuFileEditPnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileEditPnum.Click, popupFileEditPnum.Click
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+        If lvFocus.FocusedItem Is Nothing Then Exit Sub
+
+        Dim prjs_pathListNumberNew As String
+        ' The bullet marker is stripped, so the user edits only the bare part number.
+        Dim prjs_pathListNumber As String = lvFocus.FocusedItem.SubItems(5).Text.Replace("•", "")
+
+        prjs_pathListNumberNew = InputBox(INPUT_PART_NUMBER, "Брагин Коммандер 2 " & gsAppVer, prjs_pathListNumber)
+
+        ' InputBox returns an empty string on Cancel, so an empty entry cannot clear a part number
+        ' here; the delete command passes "" for that.
+        If prjs_pathListNumberNew.Length = 0 Then Exit Sub
+        If prjs_pathListNumberNew.Equals(prjs_pathListNumber) Then Exit Sub
+
+        SetPartsNumbers(lvFocus, prjs_pathListNumberNew)
+    End Sub
+
+    Private Sub mnuFileDeletePnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileDeletePnum.Click, popupFileDeletePnum.Click
+
+        Dim lvFocus As ListView = Nothing
+        Dim projsPath As String = String.Empty
+        Dim lvOther As ListView = Nothing
+        Dim projsPathOther As String = String.Empty
+        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+
+        ' An empty string asks SetPartsNumbers to remove the part number.
+        SetPartsNumbers(lvFocus, "")
+    End Sub
+
+    Private Sub mnuFileRefReplace_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileRefReplace.Click, popupFileRefReplace.Click
+
+        ' A focused row is required; lvi1 is used without a Nothing check.
+        Dim lvi1 As ListViewItem = lvRefs.FocusedItem
+        Dim refFull1 As String = lvi1.Name
+        Dim sExten As String = Path.GetExtension(refFull1)
+        Dim refFull2 As String
+        Dim entDir1 As String = lvi1.SubItems(6).Text
+        ' The two parts are joined without a separator, so the column 6 text must start with one.
+        Dim entFull1 As String = gsProjectsPath & entDir1
+        Dim msg As String
+
+        Dim qid1 As ListViewItem
+        Dim file_pnum As String
+        Dim ref_pnum As String
+        Dim i As Integer
+
+        With ofdFile
+            .InitialDirectory = DirectoryExisting(Path.GetDirectoryName(refFull1))
+            .Title = SELECT_NEW_REFERENCE
+            .FileName = Path.GetFileName(refFull1)
+            ' Extensions other than part and assembly keep the filter from the previous use of the
+            ' dialog.
+            Select Case True
+                Case sExten Like "*.[sS][lL][dD][pP][rR][tT]"
+                    .Filter = FILTER_SLDPRT
+                Case sExten Like "*.[sS][lL][dD][aA][sS][mM]"
+                    .Filter = FILTER_SLDASM
+            End Select
+
+            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            Else
+                GoTo PathEndPoint
+            End If
+        End With
+        refFull2 = ofdFile.FileName
+
+        msg = "Вы действительно хотите заменить ссылку?"
+
+        If MessQues(msg, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Exit Sub
+
+        Cursor = Cursors.WaitCursor
+        Refresh()
+
+        If AppExit() Then GoTo PathEndPoint
+
+        ' This is taken before ReferencesReplaced rewrites the file, so it describes the file as
+        ' it was before the change.
+        Dim entDateSizePath As String = DateSizePath(entFull1)
+
+        i = ReferencesReplaced(entFull1, refFull1, refFull2, False)
+
+        ' ReferencesReplaced returns the number of replaced references; 0 means the file was left
+        ' unchanged.
+        If i = 0 Then
+            MessExcl(REFERENCE_NOT_REPLACED, MessageBoxButtons.OK)
+            GoTo PathEndPoint
+        End If
+
+        ' refresh listViews
+        '
+        Dim lvSw As ListView = ActivePanel()
+        FillingPanels(lvSw.Items(0).Name, lvSw, String.Empty, Nothing)
+
+        If AppExit() Then GoTo PathEndPoint
+
+        ' update arrays Cons, Refs, filesList
+        ' and files in list
+        '
+        UpdateArraysConsRefs(entFull1, String.Empty, refFull1, refFull2, False)
+        UpdateArrayFilesListNew(entDateSizePath, entFull1, String.Empty, String.Empty, String.Empty)
+
+        ' logger
+        '
+        FileLogAppend("Замена ссылки  " & refFull1 & "  ==>  " & refFull2 & _
+                      "  в файле  " & entFull1)
+
+        ' update pictures and font in panels
+        '
+        Dim lvis() As ListViewItem = lvL.Items.Find(refFull2, False)
+        ' The new target now has at least one user, so only a NOT_USED mark is switched; other
+        ' texts are kept.
+        If Not ArrayIsEmpty(lvis) Then
+            With lvis(0).SubItems(6)
+                If .Text.Equals(NOT_USED) Then .Text = IS_USED
+            End With
+        End If
+
+        lvis = lvR.Items.Find(refFull2, False)
+        If Not ArrayIsEmpty(lvis) Then
+            With lvis(0).SubItems(6)
+                If .Text.Equals(NOT_USED) Then .Text = IS_USED
+            End With
+        End If
+
+        ' update lvRefs component
+        '
+        lvis = lvRefs.Items.Find(refFull1, False)
+        ' Only rows whose container column matches the edited file are updated, because the same
+        ' reference can appear under several containers.
+        For Each qid1 In lvis
+            If qid1.SubItems(6).Text.Equals(entDir1, StringComparison.CurrentCultureIgnoreCase) Then
+                If chkExistsRefs.Checked Then
+
+                    file_pnum = CStr(IIf(entFull1 Like "*.[sS][lL][dD][pP][rR][tT]", "base", ""))
+                    ref_pnum = GetPartNumberFromFilesList(refFull2)
+
+                    With qid1
+                        .ForeColor = Color.FromKnownColor(KnownColor.WindowText)
+                        ' Substring(1) drops the dot of the extension. For example, ".sldasm" with
+                        ' a part container gives "sldasmbase".
+                        .ImageKey = Path.GetExtension(refFull2).Substring(1) & file_pnum
+                        .Name = refFull2
+                        .SubItems(5).Text = PartNumberForListView(refFull2, CStr(.SubItems(1).Tag), ref_pnum)
+                        .Text = RelativePath(refFull2)
+                    End With
+                Else
+                    i = qid1.Index
+                    qid1.Remove()
+                    Try
+                        lvis(i).Selected = True
+                    Catch ex1 As Exception
+                        Try
+                            lvis(i - 1).Selected = True
+                        Catch ex2 As Exception
+                        End Try
+                    End Try
+                End If
+            End If
+        Next
+        lvRefs.Columns(0).Text = "Ссылки (" & (lvRefs.Items.Count).ToString & ")"
+        FileWriteProjectsPathTXT()
+
+PathEndPoint:
+        MainStatus("")
+        Cursor = Cursors.Default
+    End Sub
+
+    Private Sub mnuFileRefOLERemove_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        ' Nothing is done while the file list is still loading.
+        If MyBaseLoad() Then Exit Sub
+
+        Dim writed As Boolean = False
+
+        ' files remove OLE references
+        '
+        Dim fileName As String
+        Dim fileFullPath As String
+        Dim lvi As ListViewItem
+        Dim entDateSizePath As String
+
+        For Each lvi In lvRefs.SelectedItems
+
+            fileName = lvi.Name
+
+            ' Rows naming SolidWorks files are skipped; only OLE references are removed here.
+            If fileName Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
+                Continue For
+            End If
+
+            fileFullPath = gsProjectsPath & lvi.SubItems(6).Text
+            entDateSizePath = DateSizePath(fileFullPath)
+
+            Refresh()
+
+            If ReferencesOLEDeleted(fileFullPath, fileName) > 0 Then
+
+                If AppExit() Then Exit Sub
+
+                ' update of arrays data
+                '
+                UpdateArraysConsRefs(fileFullPath, String.Empty, fileName, String.Empty, False)
+                UpdateArrayFilesListNew(entDateSizePath, fileFullPath, fileName, String.Empty, String.Empty)
+
+                ' update of lvRefs component
+                '
+                lvi.Remove()
+
+                FileLogAppend("Удаление ссылки  " & fileName & "  в файле  " & fileFullPath)
+                ' The flag makes the files list be written once after the loop, not once per
+                ' removed reference.
+                If Not writed Then
+                    writed = True
+                End If
+            End If
+        Next
+
+        ' if references were removed write the files list
+        '
+        If writed Then FileWriteProjectsPathTXT()
+
+    End Sub
+
+    ' program close
+
+    '=============================================
+    Private Sub mnuFileExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
+        Application.Exit()
+    End Sub
+
+    ' menu select
+
+    Private Sub mnuSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+            mnuSelAllFiles.Click, mnuSelOnlyAssm.Click, mnuSelOnlyPart.Click, mnuSelOnlyDraw.Click, mnuSelAssmPart.Click
+
+        ' Each flag is True for the commands that include that file type. For example,
+        ' mnuSelAssmPart gives (True, True, False).
+        SelectFiles(sender Is mnuSelAllFiles Or sender Is mnuSelOnlyAssm Or sender Is mnuSelAssmPart, _
+                           sender Is mnuSelAllFiles Or sender Is mnuSelOnlyPart Or sender Is mnuSelAssmPart, _
+                           sender Is mnuSelAllFiles Or sender Is mnuSelOnlyDraw)
+
+    End Sub
+
+    Private Sub SelectFiles(Optional ByVal bAssm As Boolean = False, Optional ByVal bPart As Boolean = False, Optional ByVal bDraw As Boolean = False)
+
+        mbSelectFiles = True
+
+        Dim lv As ListView = Me.GetFocusedListView
+
+        If lv Is lvL Or lv Is lvR Then
+            Dim itm As ListViewItem
+            For Each itm In lv.Items
+                Dim sTmp As String = itm.SubItems(1).Text
+                ' Panel rows are matched on the icon column text.
+                If sTmp = ICON_SLDASM Then
+                    itm.Selected = bAssm
+                ElseIf sTmp = ICON_SLDPRT Then
+                    itm.Selected = bPart
+                ElseIf sTmp = ICON_SLDDRW Then
+                    itm.Selected = bDraw
+                Else
+                    itm.Selected = False
+                End If
+            Next
+            ' folders objects count
+            '
+            Me.FoldsFilesCount(lv)
+            ListViewItemSelect(lv)
+        Else
+            ' lvCons or lvRefs list
+            '
+            Dim itm As ListViewItem
+            For Each itm In lv.Items
+                ' List rows are matched on the lowercased extension without its dot, so every row
+                ' text must have an extension for Substring(1) to succeed.
+                Dim sTmp As String = Path.GetExtension(itm.Text).Substring(1).ToLower
+                If sTmp = ICON_SLDASM Then
+                    itm.Selected = bAssm
+                ElseIf sTmp = ICON_SLDPRT Then
+                    itm.Selected = bPart
+                ElseIf sTmp = ICON_SLDDRW Then
+                    itm.Selected = bDraw
+                Else
+                    itm.Selected = False
+                End If
+            Next
+        End If
+
+        With lv.SelectedItems
+            If .Count > 0 Then
+                ' Scrolling to the last selected item and then to the first leaves the first one
+                ' in view with focus.
+                .Item(.Count - 1).EnsureVisible()
+                With .Item(0)
+                    .EnsureVisible()
+                    .Focused = True
+                End With
+            End If
+        End With
+
+        mbSelectFiles = False
+
+    End Sub
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents refsDate As System.Windows.Forms.ColumnHeader
+    Friend WithEvents refsPnum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents refsConts As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkFilesSw As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFilesNoSW As System.Windows.Forms.CheckBox
+    Friend WithEvents cbLastDirsL As System.Windows.Forms.ComboBox
+    Friend WithEvents cbLastDirsR As System.Windows.Forms.ComboBox
+    Friend WithEvents mnuSettsCheckBeforeReplace As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbHiddenDel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuCmdHiddenDel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSettsSendToRecycleBin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkTree As System.Windows.Forms.CheckBox
+    Friend WithEvents btnAsR As System.Windows.Forms.Button
+    Friend WithEvents btnAsL As System.Windows.Forms.Button
+    Friend WithEvents mnuCmdSepa2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbSepa3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSettsShowConsBySelFold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkShowSldasm As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowSldasmOLE As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowSldprtOLE As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowSldprtSldprt As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowSldprtSldasm As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowSlddrw As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuSettsShowRefsBySelFold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowSearchReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileCopyPath As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileSepa4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents popupFileCopyPath As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileOpenFold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileOpenFold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbAppVer As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents mnuHelpManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSettsSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSettsHide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents leftDesi As System.Windows.Forms.ColumnHeader
+    Friend WithEvents rightDesi As System.Windows.Forms.ColumnHeader
+    Friend WithEvents mnuSettsShowDesi As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSettsGoToNewFold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSettsRequestToDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileMoveRequest As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents popupFileMoveRequest As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents chkConsWithFileName As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuFileCopy As System.Windows.Forms.ToolStripMenuItem
+End Class
