@@ -12,13 +12,6 @@ Partial Public Class frmMain
 
     ' Constants for writing settings in the Registry
 
-    Private msWinLocSize As String, mbStartWithLastDirs As Boolean, msLastDirL As String, msLastDirR As String, msLastActivePanelName As String, _
-            mbStartInCenter As Boolean, _
-            mbRequestToWorkingMode As Boolean, mbAutoFind As Boolean, _
-            mbCheckBeforeReplace As Boolean, mbSplitFiftyFifty As Boolean, _
-            mbShowAllFilesL As Boolean, mbShowAllFilesR As Boolean, mbShowImage As Boolean, mbShowConsBySelFold As Boolean, mbShowRefsBySelFold As Boolean, _
-            mbShowDesi As Boolean, mbShowOnlySWFiles As Boolean, mbShowHiddenSWFiles As Boolean, _
-            mbGoToNewFold As Boolean, mbShowSearchReport As Boolean
 
     Private Sub GetSettingReg()
         'if program is running as part of development system, then using a special folder DATA of development system

@@ -45,7 +45,7 @@ Partial Public Class frmMain
             Refresh()
             ' When the stored list yields nothing, the tree is scanned directly; the mask filter
             ' below then keeps only SolidWorks types under gsProjectsPath.
-            arrLstFiles = DirectoryGetFiles(gsProjectsPath & "\", "*.sld???", SearchOption.AllDirectories)
+            arrLstFiles = DirectoryGetFiles(gsProjectsPath & Path.DirectorySeparatorChar, "*.sld???", SearchOption.AllDirectories)
         End If
 
         ' if files list is empty

@@ -144,7 +144,7 @@ Partial Public Class frmMain
     Private Sub mnuCmdEmptyDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdEmptyDel.Click
         If MyBaseLoad() Then Exit Sub
 
-        Call DeleteEmptyDirs("Поиск пустых папок OldVersions ...", "*", "*\OldVersions*", "Найдено пустых папок — ", "Пустые папки не найдены", "Удалено пустых папок — ", "Вы действительно хотите удалить" & vbCrLf & "все пустые папки?")
+        Call DeleteEmptyDirs("Поиск пустых папок OldVersions ...", "*", "*[\/]OldVersions*", "Найдено пустых папок — ", "Пустые папки не найдены", "Удалено пустых папок — ", "Вы действительно хотите удалить" & vbCrLf & "все пустые папки?")
         ' The panels are refreshed whether or not any folders were removed.
         mnuCmdRefresh_Click(mnuCmdRefresh, Nothing)
     End Sub
@@ -161,7 +161,7 @@ Partial Public Class frmMain
     Private Sub mnuCmdHiddenDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdHiddenDel.Click
         If MyBaseLoad() Then Exit Sub
 
-        Dim iCount As Integer = DeleteFiles("Поиск файлов ~$*.SLD??? ...", "~$*.SLD???", "[aA-zZ]:*\~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]", _
+        Dim iCount As Integer = DeleteFiles("Поиск файлов ~$*.SLD??? ...", "~$*.SLD???", "*[\/]~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]", _
                                             "Файлы ~$*.SLD??? не найднены", "Удалено файлов ~$*.SLD??? — ", "~$*.SLD???")
         ' The panels are refreshed only when at least one file was deleted.
         If iCount = 0 Then Exit Sub

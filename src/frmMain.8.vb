@@ -458,7 +458,7 @@ DeleteBackups:
         Dim j As Integer = -1       'количество объектов в папке
         ' A bare drive such as "C:" becomes "C:\", so the root is listed rather than the drive's
         ' current folder.
-        If sDir.IndexOf("\"c) < 0 Then sDir &= "\"
+        If sDir.IndexOf(Path.DirectorySeparatorChar) < 0 Then sDir &= Path.DirectorySeparatorChar
         Try
             mArrFolds = Directory.GetDirectories(sDir)
         Catch ex As Exception
@@ -529,9 +529,9 @@ DeleteBackups:
                 For j = 0 To k
                     'j - очередной обрабатываемый файл
                     If mbShowOnlySWFiles = False OrElse _
-                    (mArrFiles(j) Like "[aA-zZ]:\*?*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
+                    (mArrFiles(j) Like "*?*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
                         If mbShowHiddenSWFiles OrElse _
-                        Not (mArrFiles(j) Like "[aA-zZ]:*\~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
+                        Not (mArrFiles(j) Like "*[\/]~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
                             i += 1
 
                             arr(0, i) = Path.GetFileNameWithoutExtension(mArrFiles(j))  ' Имя файла без расширения

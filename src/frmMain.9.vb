@@ -6,8 +6,6 @@ Partial Public Class frmMain
 
 #Region " CONSTANTS "
 
-    Private Const F_PATH_OTHER As Integer = 10
-    Private Const F_USED As Integer = 11
 
     'Иконки
 
@@ -73,13 +71,13 @@ Partial Public Class frmMain
 
         Select Case True
             Case isDirectory
-                ' The trailing backslash keeps a folder from matching siblings that share its
+                ' The trailing separator keeps a folder from matching siblings that share its
                 ' prefix: "C:\A\" matches "C:\A\x.sldprt" but not "C:\AB\x.sldprt".
-                firstEntryName &= "\"
+                firstEntryName &= IO.Path.DirectorySeparatorChar
             Case (isFile AndAlso chkConsWithFileName.Checked)
                 ' Matches an entry with the same file name in any folder; such rows are shown in
                 ' grey.
-                sFileMask = "*\" & System.IO.Path.GetFileName(firstEntryName)
+                sFileMask = "*[\/]" & System.IO.Path.GetFileName(firstEntryName)
         End Select
 
         Dim iNote As Integer = 0

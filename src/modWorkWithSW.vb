@@ -172,7 +172,7 @@ Module modWorkWithSW
         End If
 
         Dim iFindRefNum As Integer = 0
-        Dim sbRefAll As New Text.StringBuilder
+        Dim sbRefAll As New System.Text.StringBuilder
 
         MainStatus(FIND_REFER_3P & RelativePath(IIf(ffnRefOld.Length > 0, ffnRefOld, ffnRefNew)))
 
@@ -379,7 +379,7 @@ Module modWorkWithSW
 
     End Function
 
-    Public Function GetPartNumberFromFile(ByVal ffn As String) As String
+    Public Function GetPartNumberFromFile(ByVal ffn As String, Optional ByRef sDesignerFromFile As String = "") As String
 
         ' This pattern admits .sldprt and .sldasm but not .slddrw.
         If Not ffn Like "*.[sS][lL][dD][aApP][sSrR][mMtT]" Then Return ""
@@ -390,7 +390,17 @@ Module modWorkWithSW
 
             If AppExit() Then Exit Try
 
+            Dim oModelDoc As SldWorks.ModelDoc2 = Nothing
+            Dim bWasOpen As Boolean = IsFileOpen(ffn, oModelDoc)
+            If Not bWasOpen Then oModelDoc = ModelDocOpen(ffn)
+            If oModelDoc Is Nothing Then Exit Try
+
+            Dim sPnum As String = oModelDoc.GetCustomInfoValue("", "Part Number")
+            sDesignerFromFile = oModelDoc.GetCustomInfoValue("", "Designer")
+            If Not bWasOpen Then goSW.CloseDoc(ffn)
+
             MainStatus("")
+            Return sPnum
 
         Catch ex As Exception
             MessExce("GetPartNumberFromFile", ex)
@@ -403,6 +413,43 @@ Module modWorkWithSW
     End Function
 
     Public Function SetPartNumber(ByVal ffn As String, ByVal sPnum As String) As Boolean
+
+        Dim oModelDoc As SldWorks.ModelDoc2 = Nothing
+        Dim oError As Object = Nothing
+        Dim oWarning As Object = Nothing
+
+        MainStatus(SET_PART_NUMBER_3P)
+
+        Try
+
+            Dim bWasOpen As Boolean = IsFileOpen(ffn, oModelDoc)
+            If Not bWasOpen Then oModelDoc = ModelDocOpen(ffn)
+            If oModelDoc IsNot Nothing Then
+                oModelDoc.DeleteCustomInfo2("", "Part Number")
+                If sPnum.Length > 0 Then oModelDoc.AddCustomInfo3("", "Part Number", 30, sPnum)
+                SetPartNumber = oModelDoc.Save3(1, oError, oWarning)
+                If Not bWasOpen Then goSW.CloseDoc(ffn)
+            End If
+
+        Catch ex As Exception
+            MessExce("SetPartNumber", ex)
+        End Try
+
+        If Not SetPartNumber Then MessExcl(PN_NOT_CHANGE & vbNewLine & ffn, MessageBoxButtons.OK)
+        MainStatus("")
+
+    End Function
+
+    ''' <summary>Opens ffn silently (type from its extension); Nothing when SolidWorks cannot.</summary>
+    Private Function ModelDocOpen(ByVal ffn As String) As SldWorks.ModelDoc2
+
+        Dim iErrors As Integer, iWarnings As Integer
+        Dim iType As Integer = 1
+        If ffn Like "*.[sS][lL][dD][aA][sS][mM]" Then iType = 2
+        If ffn Like "*.[sS][lL][dD][dD][rR][wW]" Then iType = 3
+
+        If goSW Is Nothing Then Return Nothing
+        Return goSW.OpenDoc6(ffn, iType, 1, "", iErrors, iWarnings)
 
     End Function
 
