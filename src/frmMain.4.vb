@@ -679,7 +679,7 @@ PathEndPoint:
         ' and files in list
         '
         UpdateArraysConsRefs(entFull1, String.Empty, refFull1, refFull2, False)
-        UpdateArrayFilesListNew(entDateSizePath, entFull1, String.Empty, String.Empty, String.Empty)
+        UpdateArrayFilesListNew(entDateSizePath, entFull1, refFull1, refFull2, String.Empty)
 
         ' logger
         '

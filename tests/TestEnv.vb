@@ -37,7 +37,7 @@ Public Module TestEnv
     ''' <summary>Saves the settings the program reads at start; sMore are name, value pairs.</summary>
     Public Sub Settings(ByVal sProjects As String, ByVal ParamArray sMore() As String)
         Dim s() As String = {"ProjectsPath", sProjects, "RequestToWorkingMode", "0", "AutoFind", "1", "ShowSearchReport", "0",
-                             "MessAboutBadFiles", "0", "RequestToDelete", "0", "StartWithLastDirs", "0", "StartInCenter", "1"}
+                             "MessagesAboutBadFiles", "0", "RequestToDelete", "0", "StartWithLastDirs", "0", "StartInCenter", "1"}
         s = s.Concat(sMore).ToArray
         For i As Integer = 0 To s.Length - 1 Step 2
             SaveSetting("RenneBex", "Settings", s(i), s(i + 1))
