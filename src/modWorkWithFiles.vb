@@ -346,7 +346,7 @@ Module modWorkWithFiles
         End If
 
         Dim lstList As New List(Of String)
-        Dim lstCons As New List(Of String), lstRefs As New List(Of String)
+        Dim lstCons As New List(Of String), lstRefs As New HashSet(Of String)(StringComparer.CurrentCultureIgnoreCase)
         Dim lstPairs As New List(Of String())
         ReDim arrPnums(iCount - 1)
 
@@ -390,9 +390,9 @@ Module modWorkWithFiles
             For Each sRef As String In lstRefsOfFile
                 lstList.Add(RF_ & sRef)
                 lstPairs.Add(New String() {ffn, sRef, "", IIf(File.Exists(sRef), "", "miss")})
-                If Not lstCons.Contains(ffn) Then lstCons.Add(ffn)
-                If Not lstRefs.Contains(sRef, StringComparer.CurrentCultureIgnoreCase) Then lstRefs.Add(sRef)
+                lstRefs.Add(sRef)
             Next
+            If lstRefsOfFile.Count > 0 Then lstCons.Add(ffn)
 
             con1.Text = sCon1 & (i + 1).ToString & "/" & iCount.ToString
             ref1.Text = sRef1 & (i + 1).ToString & "/" & iCount.ToString
