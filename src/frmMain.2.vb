@@ -68,7 +68,7 @@ Partial Public Class frmMain
     Private mbGoToFold As Boolean = False 'to recognize go to folder
     Private mbGoToFile As Boolean = False 'to recognize go to file
     Private mbSelectProject As Boolean = False 'Project is selected from list
-    Private mbLoad As Boolean = False
+    Private mbLoad As Boolean = True
 
     Private bPreviewInCornerChecked As Boolean = False 'to check Preview of image in corner
 

@@ -198,6 +198,7 @@ Partial Public Class frmMain
         ' выводим форму по последнему месторасположению
         If mbStartInCenter = False Then
             ' прорисовка по последним настройкам
+            Me.StartPosition = FormStartPosition.Manual
             Select Case msWinLocSize
                 ' The value has the format written by MainWinLocSize: a state name or
                 ' "Left,Top,Width,Height", e.g. "100,50,800,600".

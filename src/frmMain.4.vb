@@ -807,7 +807,7 @@ PathEndPoint:
 
     '=============================================
     Private Sub mnuFileExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
-        Application.Exit()
+        Me.Close()
     End Sub
 
     ' menu select
@@ -832,7 +832,7 @@ PathEndPoint:
         If lv Is lvL Or lv Is lvR Then
             Dim itm As ListViewItem
             For Each itm In lv.Items
-                Dim sTmp As String = itm.SubItems(1).Text
+                Dim sTmp As String = itm.SubItems(1).Text.ToLower
                 ' Panel rows are matched on the icon column text.
                 If sTmp = ICON_SLDASM Then
                     itm.Selected = bAssm

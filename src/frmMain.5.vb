@@ -387,19 +387,14 @@ Partial Public Class frmMain
         Dim ffnDocx As String = Path.Combine(gsAppDir, sbSetupVerDoc.ToString & ".docx")
         Dim ffnPdf As String = Path.Combine(gsAppDir, sbSetupVerDoc.ToString & ".pdf")
         Try
-            ' The first existing file in the order .doc, .docx, .pdf is opened. Any exception from
-            ' opening it shows the "not available" message instead.
+            ' The first existing file in the order .doc, .docx, .pdf is opened, through explorer.exe
+            ' as every document, which quotes the name itself.
             If FileExists(ffnDoc, False) Then
-                ' Paths containing a space after the first character are wrapped in double quotes
-                ' before being passed to Process.Start.
-                If ffnDoc.IndexOf(" ") > 0 Then ffnDoc = Chr(34) & ffnDoc & Chr(34)
-                System.Diagnostics.Process.Start(ffnDoc)
+                ProcessStart(ffnDoc)
             ElseIf FileExists(ffnDocx, False) Then
-                If ffnDocx.IndexOf(" ") > 0 Then ffnDocx = Chr(34) & ffnDocx & Chr(34)
-                System.Diagnostics.Process.Start(ffnDocx)
+                ProcessStart(ffnDocx)
             ElseIf FileExists(ffnPdf, False) Then
-                If ffnPdf.IndexOf(" ") > 0 Then ffnPdf = Chr(34) & ffnPdf & Chr(34)
-                System.Diagnostics.Process.Start(ffnPdf)
+                ProcessStart(ffnPdf)
             Else
                 MessExcl("Руководство пользователя не найдено", MessageBoxButtons.OK)
             End If

@@ -759,7 +759,7 @@ Partial Public Class frmMain
                 popupFileNameToPnum.Enabled = bFileExists And bEnChngPNum And mbFindWasExec And Not gbReadOnly
 
 
-                mnuFilePnumToName.Enabled = bFileExists And bSaveName And bEnChngPNum And mbFindWasExec And Not gbReadOnly
+                mnuFilePnumToName.Enabled = bFileExists And bSaveName And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
                 popupFilePnumToName.Enabled = bFileExists And bSaveName And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
 
 

@@ -547,7 +547,7 @@ Partial Public Class frmMain
                 Exit Function
             Else
                 If MessQues(INVALID_ENTRY_NAME, MessageBoxButtons.RetryCancel) = Windows.Forms.DialogResult.Cancel Then
-                    Return oldName
+                    Return ""
                 End If
                 ' On retry the box is refilled with the rejected text.
                 oldName = InputEntryName

@@ -51,20 +51,33 @@ Module modCommon
     End Sub
 
     Public Function MessExcl(ByVal sText As String, Optional ByVal buttons As MessageBoxButtons = MessageBoxButtons.OK) As DialogResult
-        Return MessageBox.Show(sText, gsAppName, buttons, MessageBoxIcon.Exclamation)
+        Return MessShow(sText, buttons, MessageBoxIcon.Exclamation)
     End Function
 
     Public Function MessQues(ByVal sText As String, Optional ByVal buttons As MessageBoxButtons = MessageBoxButtons.YesNo) As DialogResult
-        Return MessageBox.Show(sText, gsAppName, buttons, MessageBoxIcon.Question)
+        Return MessShow(sText, buttons, MessageBoxIcon.Question)
     End Function
 
     Public Function MessInfo(ByVal sText As String, Optional ByVal buttons As MessageBoxButtons = MessageBoxButtons.OK) As DialogResult
-        Return MessageBox.Show(sText, gsAppName, buttons, MessageBoxIcon.Information)
+        Return MessShow(sText, buttons, MessageBoxIcon.Information)
     End Function
 
     Public Sub MessExce(ByVal sWhere As String, ByVal ex As Exception)
-        MessageBox.Show(ERROR_IN & sWhere & vbNewLine & ex.Message, gsAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessShow(ERROR_IN & sWhere & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
+
+    ''' <summary>
+    ''' The box, then the focus back to the control that had it, as Windows gives it back; under Mono
+    ''' no control has it once the box is closed.
+    ''' </summary>
+    Private Function MessShow(ByVal sText As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon) As DialogResult
+        Dim c As Control = Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(x) x.ContainsFocus)
+        Do While c IsNot Nothing AndAlso Not c.Focused
+            c = c.Controls.Cast(Of Control).FirstOrDefault(Function(x) x.ContainsFocus)
+        Loop
+        MessShow = MessageBox.Show(sText, gsAppName, buttons, icon)
+        If c IsNot Nothing Then c.Focus()
+    End Function
 
     ''' <summary>
     ''' Lets pending events through, so a click, a cancel or a close reaches the long loops.

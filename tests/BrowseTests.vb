@@ -1,4 +1,4 @@
-' Jobs 2, 4-7, 13, 16, 19, 20: browsing, containers and references, open, Explorer, show, copy path,
+' Jobs 2, 4-7, 13, 16, 19, 20, 23: browsing, containers and references, open, Explorer, show, copy path,
 ' select, refresh, find; each driven through the handler the user reaches.
 Public Class BrowseTests
 
@@ -124,6 +124,22 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
+    Public Sub HelpManualOpensThroughExplorer()
+        Dim sRoot As String = Nothing
+        Dim f As frmMain = Start(sRoot)
+        Try
+            Dim sCalls As String = FakeExplorer(sRoot), sName As String = "Файловый Коммандер 2 " & gsAppVer & ".pdf"
+            File.Copy(Path.Combine(Application.StartupPath, sName), Path.Combine(gsAppDir, sName))   ' as the build ships it
+            Assert.Empty(Answered(Sub() Key(Ctl(f, "lvL"), Keys.Control Or Keys.M)))
+            Assert.Equal(Path.Combine(gsAppDir, sName), WaitText(sCalls))
+            File.Delete(Path.Combine(gsAppDir, sName))
+            Assert.Equal({"Руководство пользователя не найдено"}, Answered(Sub() CType(Ctl(f, "mnuHelpManual"), ToolStripMenuItem).PerformClick()))
+        Finally
+            Stop_()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShowFileContainerAndReferenceOnPanel()
         Dim sRoot As String = Nothing
         Dim f As frmMain = Start(sRoot)
@@ -160,14 +176,15 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub SelectFilesByKind()
-        Dim sRoot As String = Nothing
+        Dim sRoot As String = MakeProjects()
+        Doc(Path.Combine(sRoot, "ProjA"), "BIG.SLDPRT")                      ' as SolidWorks writes it
         Dim f As frmMain = Start(sRoot)
         Try
             Dim lvL As ListView = Ctl(f, "lvL")
             Pick(lvL, "ProjA") : Enter_(f, lvL)
-            For Each s As String In {"mnuSelAllFiles 6", "mnuSelOnlyAssm 1", "mnuSelOnlyPart 4", "mnuSelOnlyDraw 1", "mnuSelAssmPart 5"}
+            For Each s As String In {"mnuSelAllFiles 7", "mnuSelOnlyAssm 1", "mnuSelOnlyPart 5", "mnuSelOnlyDraw 1", "mnuSelAssmPart 6"}
                 Run(f, "mnuSelect_Click", Ctl(f, s.Split(" "c)(0)), Nothing)
-                Assert.Equal("Папок: 0 из 1, файлов: " & s.Split(" "c)(1) & " из 7", Ctl(f, "lblCountL").Text)
+                Assert.Equal("Папок: 0 из 1, файлов: " & s.Split(" "c)(1) & " из 8", Ctl(f, "lblCountL").Text)
             Next
         Finally
             Stop_()

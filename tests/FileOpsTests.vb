@@ -29,6 +29,49 @@ Public Class FileOpsTests
     End Sub
 
     <Fact>
+    Public Sub F2WithUnwritableContainerRestoresContainersAndKeepsFile()
+        Dim sRoot As String = Nothing
+        Dim f As frmMain = Start(sRoot)
+        Try
+            Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA")
+            Dim sOld As String = Path.Combine(a, "part2.sldprt"), sAsm1 As String = Path.Combine(a, "asm1.sldasm")
+            Dim sAsm1Was As String = File.ReadAllText(sAsm1)
+            Pick(f, lvL, sOld)
+            ' asm2, the second container, is open elsewhere: it cannot be written, and asm1 was repointed before it.
+            Using New FileStream(Path.Combine(sRoot, "ProjB", "asm2.sldasm"), FileMode.Open, FileAccess.Read, FileShare.Read)
+                Assert.StartsWith("Переименование/перемещение не возможно", Answered(Sub() Run(f, "MoveRenameEntries", lvL, "part3", Nothing)).Single)
+            End Using
+            Assert.Equal(sAsm1Was, File.ReadAllText(sAsm1))
+            Assert.True(File.Exists(sOld))
+            Assert.False(File.Exists(Path.Combine(a, "part3.sldprt")))
+            Pick(f, lvL, sAsm1)
+            Assert.Contains("/ProjA/part2.sldprt", Rows(Ctl(f, "lvRefs")))
+        Finally
+            Stop_()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelAfterInvalidNameChangesNothing()
+        Dim sRoot As String = Nothing
+        Dim f As frmMain = Start(sRoot)
+        Try
+            Dim lvL As ListView = Ctl(f, "lvL"), sPart As String = Path.Combine(sRoot, "ProjA", "part2.sldprt")
+            Pick(f, Ctl(f, "lvR"), Path.Combine(sRoot, "ProjB", "asm2.sldasm"))
+            Dim sWas() As String = Directory.GetFileSystemEntries(sRoot, "*", SearchOption.AllDirectories)
+            For Each k As Keys In {Keys.F2, Keys.F5, Keys.Control Or Keys.F6, Keys.F7}
+                For Each sAnswers() As String In {({"a:b", "Cancel"}), ({"a:b", "Retry", "a:b", "Cancel"})}
+                    Pick(f, lvL, sPart)
+                    Assert.Equal(sAnswers.Length, Answered(Sub() Key(lvL, k), sAnswers).Count)
+                Next
+            Next
+            Assert.Equal(sWas, Directory.GetFileSystemEntries(sRoot, "*", SearchOption.AllDirectories))
+        Finally
+            Stop_()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub F5CopiesIntoOtherPanelUnderNewName()
         Dim sRoot As String = Nothing
         Dim f As frmMain = Start(sRoot)
@@ -82,16 +125,21 @@ Public Class FileOpsTests
     End Sub
 
     <Fact>
-    Public Sub F8AndDelDeleteUnusedFileAndEmptyFolderWithoutAsking()
+    Public Sub F8AndDelAskThenDeleteUnusedFileAndEmptyFolder()
         Dim sRoot As String = Nothing
-        Dim f As frmMain = Start(sRoot, "RequestToDelete", "0", "SendToRecycleBin", "0")
+        Dim f As frmMain = Start(sRoot, "RequestToDelete", "1", "SendToRecycleBin", "0")
         Try
-            Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA")
-            Pick(f, lvL, Path.Combine(a, "bad.sldprt"))
-            Assert.Empty(Answered(Sub() Key(lvL, Keys.F8)))
+            Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA"), sBad As String = Path.Combine(a, "bad.sldprt")
+            Pick(f, lvL, sBad)
+            Assert.Equal({"Удалить файл" & vbNewLine & sBad & "?"}, Answered(Sub() Key(lvL, Keys.F8), "No"))
+            Assert.True(File.Exists(sBad))
+            Dim iNext As Integer = lvL.Items(sBad).Index
+            Answered(Sub() Key(lvL, Keys.F8), "Yes")
+            Assert.Equal(lvL.Items(iNext).Name, lvL.FocusedItem.Name)     ' the next row selected
+            Assert.True(lvL.FocusedItem.Selected)
             Pick(f, lvL, Path.Combine(a, "OldVersions"))
-            Assert.Empty(Answered(Sub() Key(lvL, Keys.Delete)))
-            Assert.False(File.Exists(Path.Combine(a, "bad.sldprt")))
+            Answered(Sub() Key(lvL, Keys.Delete), "Yes")
+            Assert.False(File.Exists(sBad))
             Assert.False(Directory.Exists(Path.Combine(a, "OldVersions")))
             Assert.DoesNotContain("bad", Rows(lvL))
             Assert.DoesNotContain("OldVersions", Rows(lvL))

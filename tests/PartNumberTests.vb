@@ -24,6 +24,9 @@ Public Class PartNumberTests
                 Key(lvL, Keys.Control Or Keys.D)                             ' delete
                 Check(sRoot, lvL, sNew, "", "•")
                 Assert.DoesNotContain("@Part Number=", File.ReadAllText(sNew))
+                Pick(f, lvL, sNew)
+                Key(lvL, Keys.Control Or Keys.N)                             ' no Part Number: no new name
+                Assert.True(File.Exists(sNew))
                                   End Sub))
         Finally
             Stop_()

@@ -1,5 +1,4 @@
-' Jobs 1 (session log), 21 (projects folder), 22 (settings toggles), 24 (exit). Job 23 (Help) ends in
-' a MessageBox on every path here, so it has no test.
+' Jobs 1 (session log), 21 (projects folder), 22 (settings toggles), 24 (exit).
 Public Class SettingsTests
 
     ''' <summary>frmMain closed and started again on the settings as they are saved now.</summary>
@@ -95,6 +94,20 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub SavedWindowBoundsComeBackWhenNotCentred()
+        Dim sRoot As String = Nothing
+        Dim f As frmMain = Start(sRoot, "StartInCenter", "0", "WindowLocationAndSize", "20,30,1200,800")
+        Try
+            Assert.Equal({20, 30, 1200, 800}, {f.Left, f.Top, f.Width, f.Height})
+            Assert.Equal("20,30,1200,800", GetSetting("RenneBex", "Settings", "WindowLocationAndSize"))
+            f.Left = 100
+            Assert.Equal("100,30,1200,800", GetSetting("RenneBex", "Settings", "WindowLocationAndSize"))
+        Finally
+            Stop_()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LastFoldersComeBack()
         Dim sRoot As String = Nothing
         Dim f As frmMain = Start(sRoot, "StartWithLastDirs", "1", "LastDirLeft", "", "LastDirRight", "")
@@ -159,10 +172,15 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub ExitByLabelAndAfterIdleTime()
-        Dim sRoot As String = Nothing
+    Public Sub ExitByMenuLabelAndAfterIdleTime()
+        Dim sRoot As String = Nothing, sUser As String = gsUser
+        gsUser = "u" & Guid.NewGuid.ToString("N")
         Dim f As frmMain = Start(sRoot)
         Try
+            Item(f, "mnuFileExit").PerformClick()
+            Assert.True(f.IsDisposed)
+            Assert.Single(File.ReadAllLines(Path.Combine(gsAppDir, gsAppName & ".log")), Function(s) s.Contains(gsUser & "  End session"))
+            f = Start(sRoot)
             Run(f, "frmMain_Deactivate", f, EventArgs.Empty)
             Dim t As Timer = Ctl(f, "tmrEnd")
             Assert.True(t.Enabled)
@@ -174,6 +192,7 @@ Public Class SettingsTests
             Assert.True(f.IsDisposed)
         Finally
             Stop_()
+            gsUser = sUser
         End Try
     End Sub
 

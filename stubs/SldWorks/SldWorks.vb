@@ -57,8 +57,13 @@ Namespace SldWorks
                     bFound = True
                 End If
             Next
-            If bFound Then File.WriteAllText(ReferencingDocument, String.Join(sNewLine, sLines), New UTF8Encoding(False))
-            Return bFound
+            If Not bFound Then Return False
+            Try
+                File.WriteAllText(ReferencingDocument, String.Join(sNewLine, sLines), New UTF8Encoding(False))
+            Catch ex As Exception
+                Return False                    ' the container is open elsewhere or read-only
+            End Try
+            Return True
         End Function
 
         Public Function GetDocuments() As Object
