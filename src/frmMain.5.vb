@@ -387,8 +387,8 @@ Partial Public Class frmMain
         Dim ffnDocx As String = Path.Combine(gsAppDir, sbSetupVerDoc.ToString & ".docx")
         Dim ffnPdf As String = Path.Combine(gsAppDir, sbSetupVerDoc.ToString & ".pdf")
         Try
-            ' The first existing file in the order .doc, .docx, .pdf is opened, through explorer.exe
-            ' as every document, which quotes the name itself.
+            ' The first existing file in the order .doc, .docx, .pdf is opened through explorer.exe,
+            ' as every document is; ProcessStart quotes the name.
             If FileExists(ffnDoc, False) Then
                 ProcessStart(ffnDoc)
             ElseIf FileExists(ffnDocx, False) Then

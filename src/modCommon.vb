@@ -10,9 +10,6 @@ Module modCommon
     Private Const RUNNING_COPY As String = "_RunningCopy.txt"
 
     '------------------------------ Программа ---------------------------------
-    ''' <summary>
-    ''' Set from the start: Move and Resize save the window position before Load sets it again.
-    ''' </summary>
     Public gsAppName As String = Application.ProductName
     Public gsAppDir As String = ""
     Public gsAppPath As String = ""
