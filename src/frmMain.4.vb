@@ -70,7 +70,8 @@ Partial Public Class frmMain
             ' search SolidWorks files
             '
 
-            Dim SearchMask As String = gsProjectsPath & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+            ' "[", "#", "?" and "*" of the folder's own path are matched as themselves.
+            Dim SearchMask As String = gsProjectsPath.Replace("[", "[[]").Replace("#", "[#]").Replace("?", "[?]").Replace("*", "[*]") & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
             Dim file As String
 
             For Each file In arrLstFiles
@@ -104,7 +105,7 @@ Partial Public Class frmMain
 
             ' array mArrSwFiles truncation
             '
-            If iEnd > -1 Then ReDim Preserve mArrSwFiles(iEnd)
+            ReDim Preserve mArrSwFiles(iEnd)
 
         Catch ex As Exception
         End Try
@@ -458,7 +459,7 @@ PathEndPoint:
         Else
             ' Directory contents are collected before the directory is deleted, because they can
             ' no longer be listed afterwards.
-            arrDeletedFiles = Directory.GetFiles(projsPath, "*.i??", SearchOption.AllDirectories)
+            arrDeletedFiles = Directory.GetFiles(projsPath, "*.sld???", SearchOption.AllDirectories)
             If Not DirectoryDelete(projsPath, True, True, gbRequestToDelete) Then GoTo PathEndPoint
         End If
 
@@ -718,9 +719,9 @@ PathEndPoint:
 
                     With qid1
                         .ForeColor = Color.FromKnownColor(KnownColor.WindowText)
-                        ' Substring(1) drops the dot of the extension. For example, ".sldasm" with
+                        ' TrimStart drops the dot of the extension. For example, ".sldasm" with
                         ' a part container gives "sldasmbase".
-                        .ImageKey = Path.GetExtension(refFull2).Substring(1) & file_pnum
+                        .ImageKey = Path.GetExtension(refFull2).TrimStart("."c) & file_pnum
                         .Name = refFull2
                         .SubItems(5).Text = PartNumberForListView(refFull2, CStr(.SubItems(1).Tag), ref_pnum)
                         .Text = RelativePath(refFull2)
@@ -729,10 +730,10 @@ PathEndPoint:
                     i = qid1.Index
                     qid1.Remove()
                     Try
-                        lvis(i).Selected = True
+                        lvRefs.Items(i).Selected = True
                     Catch ex1 As Exception
                         Try
-                            lvis(i - 1).Selected = True
+                            lvRefs.Items(i - 1).Selected = True
                         Catch ex2 As Exception
                         End Try
                     End Try

@@ -664,9 +664,8 @@ Partial Public Class frmMain
             bOpenEnabled = bSaveName And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
             bMoveEnabled = bSaveName And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
             bMakeDirEn = bSaveName
-            ' And binds tighter than Or, so an empty folder is deletable on its own, without the
-            ' file, find, read-only and single-selection conditions.
-            bDeleteEnabled = bSaveName And bIsSWFFN And bNoSWFile And mbFindWasExec And Not gbReadOnly And iCount = 1 Or bIsEmptyDir
+            ' An empty folder is deletable without the file, find and single-selection conditions.
+            bDeleteEnabled = bSaveName And Not gbReadOnly And (bIsSWFFN And bNoSWFile And mbFindWasExec And iCount = 1 Or bIsEmptyDir)
 
             ' For a folder the Tags get an empty string instead of the folder path.
             If Not bFileExists And bIsDir Then _

@@ -353,7 +353,7 @@ Partial Public Class frmMain
         ' [b].sldprt" gives "A" & ULINE2 & "1 [b]".
         If sNameOnly Like "*[[]*[]]" Then sEx = sNameOnly.Substring(sNameOnly.LastIndexOf("["))
 
-        Return sfn & (" " & sEx).TrimStart
+        Return (sfn & " " & sEx).TrimEnd
     End Function
 
 
@@ -584,7 +584,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' A file is copied first, then references are pointed at the copy, and only then is the source
-    ''' deleted. If any step fails, the copy is deleted and the source remains.
+    ''' deleted. If any step fails, the references point at the source again, the copy is deleted
+    ''' and the source remains. A folder is moved only when it holds no file.
     ''' </summary>
     Private Function MoveRenameEntry(ByVal sfn As String, ByVal dfn As String, ByVal bOneFile As Boolean, ByVal bOneFold As Boolean) As Boolean
         MoveRenameEntry = False
@@ -603,6 +604,7 @@ Partial Public Class frmMain
                 MainStatus(DELETING_FILE_3P)
 
                 If Not FileDelete(sfn, False, False) Then
+                    ReferencesReplace(dfn, sfn)
                     FileDelete(dfn, False, False)
                     Exit Function
                 End If
@@ -615,7 +617,8 @@ Partial Public Class frmMain
                 slf = Directory.GetFiles(sfn, "*.*", SearchOption.AllDirectories)
 
                 ' A folder is moved only when neither it nor any subfolder holds a file.
-                If slf.GetUpperBound(0) < 0 Then Directory.Move(sfn, dfn)
+                If slf.GetUpperBound(0) >= 0 Then Exit Function
+                Directory.Move(sfn, dfn)
             End If
         Catch ex As Exception
             MessExce("MoveRenameEntry", ex) : Exit Function

@@ -399,7 +399,7 @@ DeleteBackups:
             lv.BeginUpdate()
             FillingPanel(sDir, lv, arr)
 
-            If arr IsNot Nothing AndAlso (sDirOther.Length > 0 And lvOther IsNot Nothing) Then
+            If arrOther IsNot Nothing AndAlso (sDirOther.Length > 0 And lvOther IsNot Nothing) Then
                 lvOther.BeginUpdate()
                 FillingPanel(sDirOther, lvOther, arrOther)
                 lvOther.EndUpdate()

@@ -170,7 +170,7 @@ Partial Public Class frmMain
                 'Секция для отладки(--!)
                 oVal.Length = 0
                 ' Drops the leading dot from the extension.
-                Dim sExt As String = System.IO.Path.GetExtension(gConRef(iSubject, i)).Substring(1)
+                Dim sExt As String = System.IO.Path.GetExtension(gConRef(iSubject, i)).TrimStart("."c)
                 oVal.Append(sExt)
                 ' The key built here, such as "sldprt" + "sldasm" = "sldprtsldasm" for a part
                 ' container holding an assembly, is both the icon key and the kind checked by the

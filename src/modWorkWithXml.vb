@@ -143,7 +143,7 @@ Module modWorkWithXml
     Private Function DocXmlSave(ByVal oDocXml As XmlDocument, Optional ByVal bMess As Boolean = False) As Boolean
 
         Try
-            oDocXml.Save(oDocXml.BaseURI.Substring(8))
+            oDocXml.Save(New Uri(oDocXml.BaseURI).LocalPath)
             Return True
         Catch ex As Exception
             If bMess Then

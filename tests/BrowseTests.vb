@@ -70,13 +70,14 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub ContainersAndReferencesOfSelection()
-        Dim sRoot As String = Nothing
+        Dim sRoot As String = MakeProjects(), a As String = Path.Combine(sRoot, "ProjA")
+        Doc(Path.Combine(sRoot, "ProjB"), "asm2.sldasm", Path.Combine(a, "part2.sldprt"), Path.Combine(a, "notes"))
         Dim f As frmMain = Start(sRoot, "ShowReferencesBySelFolder", "1")
         Try
             Dim lvL As ListView = Ctl(f, "lvL"), lvCons As ListView = Ctl(f, "lvCons"), lvRefs As ListView = Ctl(f, "lvRefs")
             Pick(lvL, "ProjB")
             Assert.Equal({"Показ контейнеров для папок отключен в настройках"}, Rows(lvCons))
-            Assert.Equal({"/ProjA/part2.sldprt"}, Rows(lvRefs))
+            Assert.Equal({"/ProjA/notes", "/ProjA/part2.sldprt"}, Rows(lvRefs))
             Pick(lvL, "ProjA") : Enter_(f, lvL)
             Pick(lvL, Path.Combine(sRoot, "ProjA", "asm1.sldasm"))
             Assert.Equal({"/ProjA/asm1.slddrw"}, Rows(lvCons))
@@ -203,6 +204,12 @@ Public Class BrowseTests
             Run(f, "mnuCmdRefresh_Click", Ctl(f, "mnuCmdRefresh"), Nothing)
             Assert.Contains("new", Rows(lvL))
             Assert.Contains("ProjC", Rows(Ctl(f, "lvR")))
+            ' The right panel's folder is gone: the left one is still refreshed, one message says why.
+            Run(f, "GoToDirectory", Ctl(f, "lvR"), Path.Combine(sRoot, "ProjC"), False)
+            Directory.Delete(Path.Combine(sRoot, "ProjC"))
+            Doc(Path.Combine(sRoot, "ProjA"), "new2.sldprt")
+            Assert.Single(Answered(Sub() Run(f, "mnuCmdRefresh_Click", Ctl(f, "mnuCmdRefresh"), Nothing)))
+            Assert.Contains("new2", Rows(lvL))
         Finally
             Stop_()
         End Try

@@ -47,6 +47,20 @@ Public Class CommonRulesTests
     End Sub
 
     <Fact>
+    Public Sub IpjUpdateSavesLibraryPathsToLoadedFile()
+        Dim sOld As String = gsProjectsPath, d As String = Path.Combine(Path.GetTempPath(), "ipj" & Guid.NewGuid.ToString("N"))
+        Dim ffn As String = Path.Combine(Directory.CreateDirectory(d).FullName, "p.ipj")
+        File.WriteAllText(ffn, "<P><ProjectPaths><ProjectPath pathtype=""Workspace""><PathName>W</PathName><Path>.</Path></ProjectPath></ProjectPaths></P>")
+        Try
+            gsProjectsPath = d
+            Assert.True(FileIpjUpdate(ffn, {Path.Combine(d, "_Lib")}, False))
+            Assert.Contains("<PathName>Lib</PathName>", File.ReadAllText(ffn))
+        Finally
+            gsProjectsPath = sOld
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PathRules()
         Assert.Equal("/a/b.sldprt", PathCombine("/a/", "/b.sldprt"))
         Assert.Equal("/a", PathCombine("/a", ""))

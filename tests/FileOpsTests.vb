@@ -29,23 +29,31 @@ Public Class FileOpsTests
     End Sub
 
     <Fact>
-    Public Sub F2WithUnwritableContainerRestoresContainersAndKeepsFile()
+    Public Sub F2WithUnwritableContainerOrSourceRestoresContainersAndKeepsFile()
         Dim sRoot As String = Nothing
         Dim f As frmMain = Start(sRoot)
         Try
             Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA")
-            Dim sOld As String = Path.Combine(a, "part2.sldprt"), sAsm1 As String = Path.Combine(a, "asm1.sldasm")
-            Dim sAsm1Was As String = File.ReadAllText(sAsm1)
-            Pick(f, lvL, sOld)
-            ' asm2, the second container, is open elsewhere: it cannot be written, and asm1 was repointed before it.
-            Using New FileStream(Path.Combine(sRoot, "ProjB", "asm2.sldasm"), FileMode.Open, FileAccess.Read, FileShare.Read)
-                Assert.StartsWith("Переименование/перемещение не возможно", Answered(Sub() Run(f, "MoveRenameEntries", lvL, "part3", Nothing)).Single)
-            End Using
-            Assert.Equal(sAsm1Was, File.ReadAllText(sAsm1))
-            Assert.True(File.Exists(sOld))
-            Assert.False(File.Exists(Path.Combine(a, "part3.sldprt")))
-            Pick(f, lvL, sAsm1)
-            Assert.Contains("/ProjA/part2.sldprt", Rows(Ctl(f, "lvRefs")))
+            Dim sOld As String = Path.Combine(a, "part2.sldprt"), sAsm1 As String = Path.Combine(a, "asm1.sldasm"), sAsm2 As String = Path.Combine(sRoot, "ProjB", "asm2.sldasm")
+            Dim sAsm1Was As String = File.ReadAllText(sAsm1), sAsm2Was As String = File.ReadAllText(sAsm2)
+            ' asm2, the second container, cannot be written, and asm1 was repointed before it; then
+            ' the old file cannot be deleted once both containers point at the copy.
+            For Each sLocked As String In {sAsm2, sOld}
+                Pick(f, lvL, sOld)
+                Process.Start("chattr", "+i " & sLocked).WaitForExit()
+                Try
+                    Dim sMess As List(Of String) = Answered(Sub() Run(f, "MoveRenameEntries", lvL, "part3", Nothing))
+                    If sLocked = sAsm2 Then Assert.StartsWith("Переименование/перемещение не возможно", sMess.Single) Else Assert.Empty(sMess)
+                Finally
+                    Process.Start("chattr", "-i " & sLocked).WaitForExit()
+                End Try
+                Assert.Equal(sAsm1Was, File.ReadAllText(sAsm1))
+                Assert.Equal(sAsm2Was, File.ReadAllText(sAsm2))
+                Assert.True(File.Exists(sOld))
+                Assert.False(File.Exists(Path.Combine(a, "part3.sldprt")))
+                Pick(f, lvL, sAsm1)
+                Assert.Contains("/ProjA/part2.sldprt", Rows(Ctl(f, "lvRefs")))
+            Next
         Finally
             Stop_()
         End Try
@@ -104,6 +112,12 @@ Public Class FileOpsTests
             Assert.Contains(sNew, File.ReadAllLines(Path.Combine(sRoot, "ProjB", "asm2.sldasm")))
             Assert.Contains("part2", Rows(lvR))
             Assert.DoesNotContain("part2", Rows(lvL))
+            ' A folder holding files stays where it is.
+            Dim sProjA As String = Path.Combine(sRoot, "ProjA")
+            Pick(f, lvL, sProjA)
+            Answered(Sub() Run(f, "MoveRenameEntries", lvL, "ProjA", lvR))
+            Assert.True(Directory.Exists(sProjA))
+            Assert.False(Directory.Exists(Path.Combine(sRoot, "ProjB", "ProjA")))
         Finally
             Stop_()
         End Try
@@ -126,10 +140,19 @@ Public Class FileOpsTests
 
     <Fact>
     Public Sub F8AndDelAskThenDeleteUnusedFileAndEmptyFolder()
-        Dim sRoot As String = Nothing
+        Dim sRoot As String = MakeProjects(), a As String = Path.Combine(sRoot, "ProjA")
+        Dim sSub As String = Path.Combine(a, "Sub"), sIn As String = Path.Combine(sSub, "in.sldprt")
+        Doc(Directory.CreateDirectory(sSub).FullName, "in.sldprt")
         Dim f As frmMain = Start(sRoot, "RequestToDelete", "1", "SendToRecycleBin", "0")
         Try
-            Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA"), sBad As String = Path.Combine(a, "bad.sldprt")
+            Dim lvL As ListView = Ctl(f, "lvL"), sBad As String = Path.Combine(a, "bad.sldprt")
+            ' Sub is empty when picked; a document put back into it afterwards goes with it.
+            File.Move(sIn, sRoot & "_in")
+            Pick(f, lvL, sSub)
+            File.Move(sRoot & "_in", sIn)
+            Answered(Sub() Key(lvL, Keys.Delete), "Yes")
+            Assert.False(Directory.Exists(sSub))
+            Assert.DoesNotContain(sIn, File.ReadAllText(StoredList(sRoot)))
             Pick(f, lvL, sBad)
             Assert.Equal({"Удалить файл" & vbNewLine & sBad & "?"}, Answered(Sub() Key(lvL, Keys.F8), "No"))
             Assert.True(File.Exists(sBad))

@@ -2,7 +2,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartFillsPanelsAndRunsSearch()
-        Dim sRoot As String = Nothing
+        Dim sRoot As String = MakeProjects("Проекты #1 [a] ")      ' Like's own signs in the folder's path
         Dim f As frmMain = Start(sRoot)
         Try
             Assert.Contains("ProjA", Rows(Ctl(f, "lvL")))

@@ -14,8 +14,8 @@ Public Module TestEnv
     ''' its drawing asm1.slddrw, the parts, a damaged bad.sldprt and a ~$ file; ProjB holds
     ''' asm2.sldasm, which uses part2 too.
     ''' </summary>
-    Public Function MakeProjects() As String
-        Dim sRoot As String = Path.Combine(Path.GetTempPath(), "rbx" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    Public Function MakeProjects(Optional ByVal sName As String = "rbx") As String
+        Dim sRoot As String = Path.Combine(Path.GetTempPath(), sName & Guid.NewGuid.ToString("N").Substring(0, 8))
         Dim a As String = Path.Combine(sRoot, "ProjA"), b As String = Path.Combine(sRoot, "ProjB")
         Directory.CreateDirectory(Path.Combine(a, "OldVersions"))
         Directory.CreateDirectory(b)
