@@ -70,8 +70,7 @@ Partial Public Class frmMain
             ' search SolidWorks files
             '
 
-            ' "[", "#", "?" and "*" of the folder's own path are matched as themselves.
-            Dim SearchMask As String = gsProjectsPath.Replace("[", "[[]").Replace("#", "[#]").Replace("?", "[?]").Replace("*", "[*]") & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+            Dim SearchMask As String = LikeLiteral(gsProjectsPath) & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
             Dim file As String
 
             For Each file In arrLstFiles
@@ -564,6 +563,8 @@ PathEndPoint:
 
     Private Sub mnuFilePnumToName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFilePnumToName.Click, popupFilePnumToName.Click
 
+        If Not ReplaceContinue() Then Exit Sub
+
         Dim lvFocus As ListView = Nothing
         Dim projsPath As String = String.Empty
         Dim lvOther As ListView = Nothing
@@ -829,6 +830,7 @@ PathEndPoint:
         mbSelectFiles = True
 
         Dim lv As ListView = Me.GetFocusedListView
+        If lv Is Nothing Then mbSelectFiles = False : Exit Sub
 
         If lv Is lvL Or lv Is lvR Then
             Dim itm As ListViewItem
@@ -854,9 +856,8 @@ PathEndPoint:
             '
             Dim itm As ListViewItem
             For Each itm In lv.Items
-                ' List rows are matched on the lowercased extension without its dot, so every row
-                ' text must have an extension for Substring(1) to succeed.
-                Dim sTmp As String = Path.GetExtension(itm.Text).Substring(1).ToLower
+                ' List rows are matched on the lowercased extension without its dot.
+                Dim sTmp As String = Path.GetExtension(itm.Text).TrimStart("."c).ToLower
                 If sTmp = ICON_SLDASM Then
                     itm.Selected = bAssm
                 ElseIf sTmp = ICON_SLDPRT Then

@@ -297,6 +297,7 @@ Partial Public Class frmMain
 
         ' Assigning the index it already has raises no SelectedIndexChanged, so the handler is
         ' called directly to reload the top folder.
+        If cb.Items.Count = 0 Then Exit Sub
         If cb.SelectedIndex = 0 Then
             cbPj_SelectedIndexChanged(cb, Nothing)
         Else
@@ -384,7 +385,7 @@ Partial Public Class frmMain
 
         FoldsFilesCount(lv)
 
-        If lv.SelectedItems.Count = 0 Then Exit Sub
+        If lv.SelectedItems.Count = 0 Then msSelectedPath = "" : FileSubMenusEnabled(lv) : Exit Sub
 
         ' Reselecting the same path does nothing; msSelectedPath is updated only after
         ' ListViewItemSelect has run.
@@ -537,6 +538,8 @@ Partial Public Class frmMain
 
         mnuFileRefReplace.Visible = False
         popupFileRefReplace.Visible = False
+        mnuFileRefReplace.Enabled = False
+        popupFileRefReplace.Enabled = False
 
         lblFileRename.Enabled = False
         lblFileCopy.Enabled = False
@@ -772,6 +775,8 @@ Partial Public Class frmMain
 
                 mnuFileRefReplace.Visible = bIsSWDot And mbFindWasExec And Not gbReadOnly
                 popupFileRefReplace.Visible = bIsSWDot And mbFindWasExec And Not gbReadOnly
+                mnuFileRefReplace.Enabled = bIsSWDot And mbFindWasExec And Not gbReadOnly
+                popupFileRefReplace.Enabled = bIsSWDot And mbFindWasExec And Not gbReadOnly
 
 
             End If

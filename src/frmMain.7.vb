@@ -338,8 +338,8 @@ Partial Public Class frmMain
 
 
     Private Function FileNameFromPartNumber(ByVal lv As ListView) As String
-        Dim sPN As String = lv.FocusedItem.SubItems(5).Text.Replace("•", "")
-        Dim sFFN As String = lv.FocusedItem.Name
+        Dim sPN As String = lv.SelectedItems(0).SubItems(5).Text.Replace("•", "")
+        Dim sFFN As String = lv.SelectedItems(0).Name
         ' The reverse of PartNumberByFullFileName: " becomes '', / becomes ULINE2, and other
         ' characters not allowed in file names become "_". The result has no extension.
         Dim sfn As String = sPN.Replace("""", "''").Replace("*", "_").Replace("/", ULINE2).Replace("\", "_") _

@@ -51,7 +51,10 @@ Partial Public Class frmMain
                 End If
             Next i
             If ffnRefOld Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then ' файлы SolidWorks
-                UpdateArraySwRefs(ffnRefOld, ffnRefNew)
+                ' The old file stays a reference while another container still names it.
+                ConToArray(mArrSwRefs, ffnRefNew)
+                If Not Enumerable.Range(0, gConRef.GetLength(1)).Any(Function(j) String.Equals(gConRef(1, j), ffnRefOld, StringComparison.CurrentCultureIgnoreCase)) Then _
+                    UpdateArraySwRefs(ffnRefOld, "")
                 UpdateArraySwCons(ffnRefOld, ffnRefNew, "")
             End If
 
@@ -211,7 +214,7 @@ Partial Public Class frmMain
 
             ' --------- делаем резервную копию контейнера --------------
             EqualItemsUpdate(lvCons, k, ICON_REPLACE, Color.DarkMagenta, sRefOld) ' показать как заменяемый - DarkMagenta
-            ' Backup names carry the row index: row 3 "D:\Pj\asm.sldasm" becomes "asm3.sldasm".
+            ' Backup names carry the row index: row 3 "D:\Pj\asm.sldasm" becomes "asm_3.sldasm".
             ' This keeps equal file names from different folders apart in the one backup folder.
             ' The restore loop rebuilds the name from lvi.Index, so rows must keep their order
             ' between backup and restore.
@@ -313,7 +316,7 @@ DeleteBackups:
 
     Private Function FileNameWithIndex(ByVal ffn As String, ByVal iIndex As Integer) As String
         Return Path.GetFileNameWithoutExtension(ffn) _
-                            & iIndex.ToString & Path.GetExtension(ffn)
+                            & "_" & iIndex.ToString & Path.GetExtension(ffn)
     End Function
 
     ' обновление в обоих lv.Items.SubItems(6) (RelPath)

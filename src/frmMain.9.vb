@@ -77,7 +77,7 @@ Partial Public Class frmMain
             Case (isFile AndAlso chkConsWithFileName.Checked)
                 ' Matches an entry with the same file name in any folder; such rows are shown in
                 ' grey.
-                sFileMask = "*[\/]" & System.IO.Path.GetFileName(firstEntryName)
+                sFileMask = "*[\/]" & LikeLiteral(System.IO.Path.GetFileName(firstEntryName))
         End Select
 
         Dim iNote As Integer = 0
@@ -171,7 +171,7 @@ Partial Public Class frmMain
                 oVal.Length = 0
                 ' Drops the leading dot from the extension.
                 Dim sExt As String = System.IO.Path.GetExtension(gConRef(iSubject, i)).TrimStart("."c)
-                oVal.Append(sExt)
+                oVal.Append(sExt.ToLower)
                 ' The key built here, such as "sldprt" + "sldasm" = "sldprtsldasm" for a part
                 ' container holding an assembly, is both the icon key and the kind checked by the
                 ' filter boxes.
@@ -183,7 +183,7 @@ Partial Public Class frmMain
                     oVal.Append(gConRef(3, i))
                 ElseIf iSubject = 0 Then
                     If gConRef(1, i) Like "*.[sS][lL][dD][aApP][sSrR][mMtT]" Then
-                        If gConRef(0, i) Like "*.[sS][lL][dD][pP][rR][tT]" Then oVal.Append(System.IO.Path.GetExtension(gConRef(1, i)).Substring(1))
+                        If gConRef(0, i) Like "*.[sS][lL][dD][pP][rR][tT]" Then oVal.Append(System.IO.Path.GetExtension(gConRef(1, i)).Substring(1).ToLower)
 
                     ElseIf Not gConRef(1, i) Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
                         ' A reference that is not an assembly, part or drawing gets the "ole"

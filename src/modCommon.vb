@@ -92,6 +92,11 @@ Module modCommon
         Return gsAppName & " " & gsAppVer & IIf(gbReadOnly, READ_ONLY, "")
     End Function
 
+    ''' <summary>s for a Like pattern: its "[", "#", "?" and "*" match themselves.</summary>
+    Public Function LikeLiteral(ByVal s As String) As String
+        Return s.Replace("[", "[[]").Replace("#", "[#]").Replace("?", "[?]").Replace("*", "[*]")
+    End Function
+
     ''' <summary>
     ''' ffn below gsProjectsPath, starting with the separator, so gsProjectsPath &amp; the result
     ''' gives ffn back; a path outside gsProjectsPath is returned unchanged.

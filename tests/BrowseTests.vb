@@ -63,6 +63,11 @@ Public Class BrowseTests
             Assert.Equal("\*.*", Ctl(f, "lblL").Text)
             Run(f, "btnAsOther_Click", Ctl(f, "btnAsR"), Nothing)
             Assert.Equal(Ctl(f, "lblR").Text, Ctl(f, "lblL").Text)
+            ' A projects folder without SolidWorks files lists no projects: Top stays where it is.
+            Stop_()
+            Answered(Sub() f = Start(Directory.CreateDirectory(sRoot & "_0").FullName))
+            Run(f, "btnTopDir_Click", Ctl(f, "btnTopDirL"), Nothing)
+            Assert.Equal("\*.*", Ctl(f, "lblL").Text)
         Finally
             Stop_()
         End Try
@@ -70,23 +75,28 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub ContainersAndReferencesOfSelection()
-        Dim sRoot As String = MakeProjects(), a As String = Path.Combine(sRoot, "ProjA")
-        Doc(Path.Combine(sRoot, "ProjB"), "asm2.sldasm", Path.Combine(a, "part2.sldprt"), Path.Combine(a, "notes"))
+        Dim sRoot As String = MakeProjects(), a As String = Path.Combine(sRoot, "ProjA"), b As String = Path.Combine(sRoot, "ProjB")
+        Doc(b, "asm2.sldasm", Path.Combine(a, "part2.sldprt"), Path.Combine(a, "notes"), Path.Combine(b, "p [1].sldprt"))
+        Doc(a, "p [1].sldprt") : Doc(b, "p [1].sldprt")                       ' one name in two folders
+        Doc(a, "ASM1B.SLDDRW", Path.Combine(a, "asm1.sldasm"))               ' as SolidWorks writes it
         Dim f As frmMain = Start(sRoot, "ShowReferencesBySelFolder", "1")
         Try
             Dim lvL As ListView = Ctl(f, "lvL"), lvCons As ListView = Ctl(f, "lvCons"), lvRefs As ListView = Ctl(f, "lvRefs")
             Pick(lvL, "ProjB")
             Assert.Equal({"Показ контейнеров для папок отключен в настройках"}, Rows(lvCons))
-            Assert.Equal({"/ProjA/notes", "/ProjA/part2.sldprt"}, Rows(lvRefs))
+            Assert.Equal({"/ProjA/notes", "/ProjA/part2.sldprt", "/ProjB/p [1].sldprt"}, Rows(lvRefs))
             Pick(lvL, "ProjA") : Enter_(f, lvL)
             Pick(lvL, Path.Combine(sRoot, "ProjA", "asm1.sldasm"))
-            Assert.Equal({"/ProjA/asm1.slddrw"}, Rows(lvCons))
+            Assert.Equal({"/ProjA/asm1.slddrw", "/ProjA/ASM1B.SLDDRW"}, Rows(lvCons))
             Assert.Equal({"/ProjA/missing.sldprt", "/ProjA/part1.sldprt", "/ProjA/part2.sldprt", "/ProjA/spec.txt"}, Rows(lvRefs))
             Ctl(f, "chkMissingRefs").Checked = False
             Ctl(f, "chkFilesNoSW").Checked = False
             Assert.Equal({"/ProjA/part1.sldprt", "/ProjA/part2.sldprt"}, Rows(lvRefs))
             Ctl(f, "chkShowSlddrw").Checked = False
             Assert.Equal({"Контейнеры не найдены"}, Rows(lvCons))
+            Ctl(f, "chkConsWithFileName").Checked = True
+            Pick(lvL, Path.Combine(a, "p [1].sldprt"))
+            Assert.Equal({"/ProjB/asm2.sldasm"}, Rows(lvCons))
         Finally
             Stop_()
         End Try
@@ -187,6 +197,12 @@ Public Class BrowseTests
                 Run(f, "mnuSelect_Click", Ctl(f, s.Split(" "c)(0)), Nothing)
                 Assert.Equal("Папок: 0 из 1, файлов: " & s.Split(" "c)(1) & " из 8", Ctl(f, "lblCountL").Text)
             Next
+            ' A check box focused, or the references list with its one row of text: nothing to select.
+            For Each c As Control In {Ctl(f, "chkFilesSw"), Ctl(f, "lvRefs")}
+                c.Focus() : Application.DoEvents()
+                Run(f, "mnuSelect_Click", Ctl(f, "mnuSelAllFiles"), Nothing)
+            Next
+            Assert.Empty(CType(Ctl(f, "lvRefs"), ListView).SelectedItems)
         Finally
             Stop_()
         End Try

@@ -30,28 +30,31 @@ Public Class FileOpsTests
 
     <Fact>
     Public Sub F2WithUnwritableContainerOrSourceRestoresContainersAndKeepsFile()
-        Dim sRoot As String = Nothing
+        Dim sRoot As String = MakeProjects(), a As String = Path.Combine(sRoot, "ProjA"), b As String = Path.Combine(sRoot, "ProjB")
+        Dim sOld As String = Path.Combine(a, "part2.sldprt")
+        ' Thirteen containers: the backups of rows 1 (k1) and 11 (k) keep names of their own.
+        For Each s As String In {"k1", "n1", "n2", "n3", "n4", "n5", "n6", "n7", "n8"} : Doc(a, s & ".sldasm", "@Part Number=" & s, sOld) : Next
+        Doc(b, "k.sldasm", sOld) : Doc(b, "z.sldasm", sOld)
+        Dim sCons() As String = Directory.GetFiles(sRoot, "*.sldasm", SearchOption.AllDirectories)
+        Dim sWas() As String = sCons.Select(Function(s) File.ReadAllText(s)).ToArray
         Dim f As frmMain = Start(sRoot)
         Try
-            Dim lvL As ListView = Ctl(f, "lvL"), a As String = Path.Combine(sRoot, "ProjA")
-            Dim sOld As String = Path.Combine(a, "part2.sldprt"), sAsm1 As String = Path.Combine(a, "asm1.sldasm"), sAsm2 As String = Path.Combine(sRoot, "ProjB", "asm2.sldasm")
-            Dim sAsm1Was As String = File.ReadAllText(sAsm1), sAsm2Was As String = File.ReadAllText(sAsm2)
-            ' asm2, the second container, cannot be written, and asm1 was repointed before it; then
-            ' the old file cannot be deleted once both containers point at the copy.
-            For Each sLocked As String In {sAsm2, sOld}
+            Dim lvL As ListView = Ctl(f, "lvL")
+            ' asm2 (row 10) or z (row 12) cannot be written, and the rows before it were repointed;
+            ' then the old file cannot be deleted once every container points at the copy.
+            For Each sLocked As String In {Path.Combine(b, "asm2.sldasm"), Path.Combine(b, "z.sldasm"), sOld}
                 Pick(f, lvL, sOld)
                 Process.Start("chattr", "+i " & sLocked).WaitForExit()
                 Try
                     Dim sMess As List(Of String) = Answered(Sub() Run(f, "MoveRenameEntries", lvL, "part3", Nothing))
-                    If sLocked = sAsm2 Then Assert.StartsWith("Переименование/перемещение не возможно", sMess.Single) Else Assert.Empty(sMess)
+                    If sLocked = sOld Then Assert.Empty(sMess) Else Assert.StartsWith("Переименование/перемещение не возможно", sMess.Single)
                 Finally
                     Process.Start("chattr", "-i " & sLocked).WaitForExit()
                 End Try
-                Assert.Equal(sAsm1Was, File.ReadAllText(sAsm1))
-                Assert.Equal(sAsm2Was, File.ReadAllText(sAsm2))
+                Assert.Equal(sWas, sCons.Select(Function(s) File.ReadAllText(s)))
                 Assert.True(File.Exists(sOld))
                 Assert.False(File.Exists(Path.Combine(a, "part3.sldprt")))
-                Pick(f, lvL, sAsm1)
+                Pick(f, lvL, Path.Combine(a, "asm1.sldasm"))
                 Assert.Contains("/ProjA/part2.sldprt", Rows(Ctl(f, "lvRefs")))
             Next
         Finally
@@ -155,7 +158,10 @@ Public Class FileOpsTests
             Assert.DoesNotContain(sIn, File.ReadAllText(StoredList(sRoot)))
             Pick(f, lvL, sBad)
             Assert.Equal({"Удалить файл" & vbNewLine & sBad & "?"}, Answered(Sub() Key(lvL, Keys.F8), "No"))
+            lvL.SelectedItems.Clear() : Application.DoEvents()
+            Assert.Empty(Answered(Sub() Key(lvL, Keys.Delete)))                    ' no row selected
             Assert.True(File.Exists(sBad))
+            Pick(f, lvL, sBad)
             Dim iNext As Integer = lvL.Items(sBad).Index
             Answered(Sub() Key(lvL, Keys.F8), "Yes")
             Assert.Equal(lvL.Items(iNext).Name, lvL.FocusedItem.Name)     ' the next row selected
@@ -180,6 +186,8 @@ Public Class FileOpsTests
         Try
             Dim lvRefs As ListView = Ctl(f, "lvRefs")
             Dim sAsm As String = Path.Combine(a, "asm1.sldasm"), sNew As String = Path.Combine(a, "part3.sldprt")
+            Pick(f, Ctl(f, "lvL"), a)
+            Assert.Empty(Answered(Sub() Key(Ctl(f, "lvL"), Keys.Control Or Keys.R)))    ' not in a panel
             Pick(f, Ctl(f, "lvL"), sAsm)
             Pick(f, lvRefs, Path.Combine(a, "missing.sldprt"))
             Answered(Sub() Key(lvRefs, Keys.Control Or Keys.R), sNew, "Yes")
@@ -190,6 +198,10 @@ Public Class FileOpsTests
             Pick(f, Ctl(f, "lvL"), sAsm)
             Assert.Contains("/ProjA/part3.sldprt", Rows(lvRefs))
             Assert.DoesNotContain("/ProjA/missing.sldprt", Rows(lvRefs))
+            ' asm2 still uses part2 once asm1 no longer does.
+            Pick(f, lvRefs, Path.Combine(a, "part2.sldprt"))
+            Answered(Sub() Key(lvRefs, Keys.Control Or Keys.R), sNew, "Yes")
+            Assert.True(f.FileIsReference(Path.Combine(a, "part2.sldprt")))
         Finally
             Stop_()
         End Try

@@ -28,6 +28,20 @@ Public Class PartNumberTests
                 Key(lvL, Keys.Control Or Keys.N)                             ' no Part Number: no new name
                 Assert.True(File.Exists(sNew))
                                   End Sub))
+            ' With drawings hidden Ctrl+N asks first, as F2 does.
+            Dim sPart2 As String = Path.Combine(a, "part2.sldprt")
+            Ctl(f, "chkShowSlddrw").Checked = False
+            Pick(f, lvL, sPart2)
+            Assert.Single(Answered(Sub() Key(lvL, Keys.Control Or Keys.N), "No"))
+            Assert.True(File.Exists(sPart2))
+            Ctl(f, "chkShowSlddrw").Checked = True
+            ' Two rows selected: the row renamed gives its own Part Number.
+            lvL.Items(Path.Combine(a, "asm1.sldasm")).Selected = True
+            Dim it0 As ListViewItem = lvL.SelectedItems(0)
+            lvL.SelectedItems(1).Focused = True
+            Dim sTo As String = Path.Combine(a, it0.SubItems(5).Text.Replace("•", "") & Path.GetExtension(it0.Name))
+            Answered(Sub() Key(lvL, Keys.Control Or Keys.N))
+            Assert.True(File.Exists(sTo))
         Finally
             Stop_()
         End Try
