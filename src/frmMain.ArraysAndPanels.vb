@@ -1,16 +1,7 @@
 Imports System.IO
-Imports RenneBex.VBCommand
 Imports RenneBex.modCommon
 Imports RenneBex.modWorkWithSW
-Imports RenneBex.modWorkWithColumns
-Imports RenneBex.modSWConst
-Imports RenneBex.VBCommand.Cmd
-Imports RenneBex.CConstants
-Imports RenneBex.modConstants
 Imports RenneBex.modWorkWithFiles
-Imports RenneBex.modCommonForms
-Imports RenneBex.MibeTo.CBCommand
-Imports RenneBex.modErrorMsg
 
 Partial Public Class frmMain
     Inherits Form

@@ -1,10 +1,5 @@
 Option Explicit On
 
-Imports RenneBex.clsUtilities
-Imports RenneBex.clsRegistry
-Imports RenneBex.clsTextFile
-Imports RenneBex.frmMDIChild
-
 Imports System.IO
 
 Imports System.Collections.Generic

@@ -1,11 +1,5 @@
 Imports RenneBex.modCommon
 Imports RenneBex.modWorkWithFiles
-Imports RenneBex.PanelCls
-Imports RenneBex.SearchCls
-Imports RenneBex.PropertiesSWFiles
-Imports RenneBex.MethodExtension
-Imports SW = SolidWorks.Interop.sldworks
-Imports SWConst = SolidWorks.Interop.swconst
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports System.Environment
 Imports System.Runtime.InteropServices
 
-Imports System.IO                                      '2011.12.28
+Imports System.IO
 
 Module modWorkWithSW
 
