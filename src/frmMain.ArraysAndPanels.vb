@@ -285,7 +285,7 @@ Partial Public Class frmMain
         lvCons.Items(0).EnsureVisible()
 
 DeleteBackups:
-        MainStatus(DELETING_BACKUP_COPYES_3P)
+        MainStatus(DELETING_BACKUP_COPIES_3P)
         ' ------- удаляем папки с резервными копиями и временными файлами -----
         DirectoryDelete(sCommander2, True, False, False)
 

@@ -31,7 +31,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuCmdLibrPathsUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Dim ffnSelected As String = ""
         ' An empty selection still passes this check and leaves ffnSelected empty, so the ffnIpj
         ' length test below is what stops that case.
@@ -142,7 +142,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub mnuCmdEmptyDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdEmptyDel.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
         Call DeleteEmptyDirs("Поиск пустых папок OldVersions ...", "*", "*[\/]OldVersions*", "Найдено пустых папок — ", "Пустые папки не найдены", "Удалено пустых папок — ", "Вы действительно хотите удалить" & vbCrLf & "все пустые папки?")
         ' The panels are refreshed whether or not any folders were removed.
@@ -150,7 +150,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuCmdOldVerDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdOldVerDel.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         mnuCmdRefresh_Click(mnuCmdRefresh, Nothing)
         Me.Cursor = Cursors.Default
     End Sub
@@ -159,7 +159,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuCmdHiddenDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdHiddenDel.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
         Dim iCount As Integer = DeleteFiles("Поиск файлов ~$*.SLD??? ...", "~$*.SLD???", "*[\/]~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]", _
                                             "Файлы ~$*.SLD??? не найднены", "Удалено файлов ~$*.SLD??? — ", "~$*.SLD???")
@@ -181,12 +181,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuCmdFindRefs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdFindRefs.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Call FindFilesAndRefs()
     End Sub
 
     Private Sub mnuCmdFindFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdFindFiles.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         frmFind.ShowDialog()
     End Sub
 
@@ -209,14 +209,14 @@ Partial Public Class frmMain
         Call FindFilesAndRefs()
     End Sub
 
-    Private Sub mnuSettsStartInCenter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsStartInCenter.Click
+    Private Sub mnuSettsStartInCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsStartInCenter.Click
         mbStartInCenter = mnuSettsStartInCenter.Checked
         ' Each setting is stored under the "Settings" section as the string "1" or "0".
         SaveSetting(gsAppName, "Settings", START_IN_CENTER, IIf(mbStartInCenter, "1", "0"))
         Call SettsShowDropDown(mnuSettsStartInCenter)
     End Sub
 
-    Private Sub mnuSettsStartWithLastDirs_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsStartWithLastDirs.Click
+    Private Sub mnuSettsStartWithLastDirs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsStartWithLastDirs.Click
         mbStartWithLastDirs = mnuSettsStartWithLastDirs.Checked
         SaveSetting(gsAppName, "Settings", START_WITH_LAST_DIRS, IIf(mbStartWithLastDirs, "1", "0"))
         Call SettsShowDropDown(mnuSettsStartWithLastDirs)
@@ -234,7 +234,7 @@ Partial Public Class frmMain
         Call SettsShowDropDown(mnuSettsAutoFind)
     End Sub
 
-    Private Sub mnuSettsCheckBeforeReplce_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsCheckBeforeReplace.CheckedChanged
+    Private Sub mnuSettsCheckBeforeReplace_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsCheckBeforeReplace.CheckedChanged
         mbCheckBeforeReplace = mnuSettsCheckBeforeReplace.Checked
         SaveSetting(gsAppName, "Settings", CHECK_BEFORE_REPLACE, IIf(mbCheckBeforeReplace, "1", "0"))
         Call SettsShowDropDown(mnuSettsCheckBeforeReplace)
@@ -249,7 +249,7 @@ Partial Public Class frmMain
         Call SettsShowDropDown(mnuSettsSplitFiftyFifty)
     End Sub
 
-    Private Sub mnuSendToRecycleBin_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsSendToRecycleBin.CheckedChanged
+    Private Sub mnuSettsSendToRecycleBin_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsSendToRecycleBin.CheckedChanged
         gbSendToRecycleBin = mnuSettsSendToRecycleBin.Checked
         SaveSetting(gsAppName, "Settings", SEND_TO_RECYCLEBIN, IIf(gbSendToRecycleBin, "1", "0"))
         Call SettsShowDropDown(mnuSettsSendToRecycleBin)
@@ -303,7 +303,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSettsShowOnlySWFiles_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsShowOnlySWFiles.CheckedChanged
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         mbShowOnlySWFiles = mnuSettsShowOnlySWFiles.Checked
         SaveSetting(gsAppName, "Settings", SHOW_ONLY_SW_FILES, IIf(mbShowOnlySWFiles, "1", "0"))
         Call SettsShowDropDown(mnuSettsShowOnlySWFiles)
@@ -311,7 +311,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSettsShowHiddenSWFiles_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettsShowHiddenSWFiles.CheckedChanged
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         mbShowHiddenSWFiles = mnuSettsShowHiddenSWFiles.Checked
         SaveSetting(gsAppName, "Settings", SHOW_HIDDEN_SW_FILES, IIf(mbShowHiddenSWFiles, "1", "0"))
         Call SettsShowDropDown(mnuSettsShowHiddenSWFiles)
@@ -353,7 +353,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub SettsShowDropDown(ByVal mnuMenuItem As ToolStripMenuItem)
         If Me.Cursor = Cursors.AppStarting Then Exit Sub
-        If (mbShowImageChecked Or bPreviewInCornerChecked) Then Exit Sub
+        If (mbShowImageChecked Or mbPreviewInCornerChecked) Then Exit Sub
         mnuSetts.ShowDropDown()
         mnuMenuItem.Select()
     End Sub
@@ -416,28 +416,28 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tsbLibrPathsUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Call mnuCmdLibrPathsUpdate_Click(Nothing, Nothing)
     End Sub
 
     Private Sub tsbLibrPathsUpdateAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Call mnuCmdLibrPathsUpdateAll_Click(Nothing, Nothing)
     End Sub
 
     Private Sub tsbFindRefs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbFindRefs.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Me.Refresh()
         Call FindFilesAndRefs()
     End Sub
 
     Private Sub tsbFindFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbFindFiles.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Call mnuCmdFindFiles_Click(mnuCmdFindFiles, Nothing)
     End Sub
 
     Private Sub tsbShowAllFiles_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbShowAllFiles.CheckedChanged
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         ' While mbPanelGotFocus is True the change is neither saved nor followed by a refresh.
         If mbPanelGotFocus = True Then Exit Sub
         ' The setting is stored per panel, under SHOW_ALL_FILES_L or SHOW_ALL_FILES_R, depending
@@ -464,13 +464,13 @@ Partial Public Class frmMain
 
     Private Sub tsbPreviewInCorner_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPreviewInCorner.CheckedChanged
         ' Same guard as tsbShowImage_CheckedChanged, for the preview-in-corner pair.
-        bPreviewInCornerChecked = True
+        mbPreviewInCornerChecked = True
         mnuSettsShowImageInCorner.Checked = tsbPreviewInCorner.Checked
-        bPreviewInCornerChecked = False
+        mbPreviewInCornerChecked = False
     End Sub
 
     Private Sub tsbOlVerDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbOlVerDel.Click
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         Call mnuCmdOldVerDel_Click(mnuCmdOldVerDel, Nothing)
     End Sub
 

@@ -304,8 +304,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Function IfOneUsed(arrFiles() As String) As String
-        ' While MyBaseLoad() returns True the result is empty; an empty array gives NOT_USED.
-        If MyBaseLoad() Then Return ""
+        ' While IsLoadingOrHidden() returns True the result is empty; an empty array gives NOT_USED.
+        If IsLoadingOrHidden() Then Return ""
 
         For Each sFile As String In arrFiles
             If UsedOrUnused(sFile).Equals(IS_USED) Then Return IS_USED
@@ -317,7 +317,7 @@ Partial Public Class frmMain
 
     Private Function UsedOrUnused(ffn As String) As String
         'Проверка: является ли файл ссылкой в каком-то контейнере
-        If MyBaseLoad() Then Return ""
+        If IsLoadingOrHidden() Then Return ""
         Try
             If FileIsReference(ffn) Then Return IS_USED
             ' Files that are neither assemblies nor parts and are not referenced get an empty
@@ -333,7 +333,7 @@ Partial Public Class frmMain
 
     Private Function ReferOrNotRefer(ffn As String) As String
         'Является ли файл контейнером
-        If MyBaseLoad() Then Return ""
+        If IsLoadingOrHidden() Then Return ""
         If Not ffn Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then Return ""
         Try
             Return CStr(IIf(FileIsContainer(ffn), REFS_EXISTS, REFS_NOT_FOUND))
@@ -441,7 +441,7 @@ Partial Public Class frmMain
 
     Private Function FileNameEqualPartNumber(ffn As String, sType As String, sPartNumber As String) As Boolean
 
-        If MyBaseLoad() Then Return True
+        If IsLoadingOrHidden() Then Return True
         If sType.Length = 0 Then Return True
         ' sType has no dot, so one is added for the pattern; non-SolidWorks types never get the
         ' mark.

@@ -31,7 +31,7 @@ Partial Public Class frmMain
     Private mbShowAllFilesL As Boolean = False 'Initial value is used if load value from registry is failed
     Private mbShowAllFilesR As Boolean = False 'Initial value is used if load value from registry is failed
     Private mbShowImage As Boolean = True 'Initial value is used if load value from registry is failed
-    Private mbShowImageChecked As Boolean = False 'Initial value is used if load value from registry is failed
+    Private mbShowImageChecked As Boolean = False
     Private mbShowConsBySelFold As Boolean = False 'Initial value is used if load value from registry is failed
     Private mbShowRefsBySelFold As Boolean = False 'Initial value is used if load value from registry is failed
     Private mbShowDesi As Boolean = False 'Initial value is used if load value from registry is failed
@@ -54,7 +54,7 @@ Partial Public Class frmMain
     Private mbCopy As Boolean = False 'to recognize copy action during rename replace
     Private mbMakeDirectory As Boolean = False 'to recognize directory creating during rename replace
     Private mbPanelGotFocus As Boolean = False
-    Private mbListViewItemSlect As Boolean = False
+    Private mbListViewItemSelect As Boolean = False
     Private mbReplaceCheck As Boolean = False 'to recognize checking of replacing
     Private mbReplaceCheckCancel As Boolean = False 'to recognize canceling of replacing
     Private mbReplacesReference As Boolean = False 'to recognize replacing procedure for references 
@@ -65,7 +65,7 @@ Partial Public Class frmMain
     Private mbSelectProject As Boolean = False 'Project is selected from list
     Private mbLoad As Boolean = True
 
-    Private bPreviewInCornerChecked As Boolean = False 'to check Preview of image in corner
+    Private mbPreviewInCornerChecked As Boolean = False 'to check Preview of image in corner
 
     ''' <summary>
     ''' Field initializers have already run here, so the defaults are set before the controls exist.

@@ -236,7 +236,7 @@ PathEndPoint:
         If ReplaceContinue Then ReplaceContinue = chkShowSldprtSldprt.Checked
         If ReplaceContinue Then ReplaceContinue = chkShowSldprtSldasm.Checked
         If ReplaceContinue Then ReplaceContinue = chkShowSlddrw.Checked
-        If Not ReplaceContinue Then ReplaceContinue = (MessExcl(ATTENSION, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes)
+        If Not ReplaceContinue Then ReplaceContinue = (MessExcl(ATTENTION, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes)
     End Function
 
     Private Sub mnuFileRename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileRename.Click, popupFileRename.Click
@@ -752,7 +752,7 @@ PathEndPoint:
     Private Sub mnuFileRefOLERemove_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
         ' Nothing is done while the file list is still loading.
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
         Dim writed As Boolean = False
 

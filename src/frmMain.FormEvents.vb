@@ -6,7 +6,7 @@ Partial Public Class frmMain
 
 #Region " Упрощение правки файлов"
 
-    Private Function MyBaseLoad() As Boolean
+    Private Function IsLoadingOrHidden() As Boolean
         ' True while loading or while the form is hidden, so Move and Resize do not save the
         ' window position in those states.
         Return mbLoad Or Not Me.Visible
@@ -33,8 +33,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim sTextDblClick As String
-        Dim lResult As Boolean = False
+        Dim sUserOfRunningCopy As String
+        Dim bFindAnyway As Boolean = False
         Dim iCountAllDocs As Integer = 0
         Dim sSWVer As String = ""
         Dim AppVer() As String
@@ -68,13 +68,10 @@ Partial Public Class frmMain
 
         ' A non-empty result means another copy is already running. Declining read-only mode
         ' closes this copy.
-        sTextDblClick = UserWhoRunCopyApp()
-        If sTextDblClick.Length > 0 Then
-            If MessExcl(APP_RUN_BY_YSER & sTextDblClick.ToLower() & "." & vbNewLine _
-                 & "Во избежание ошибок не допускается" & vbNewLine _
-                 & "запуск более одного экземпляра программы." & vbNewLine _
-                 & vbNewLine _
-                 & "Продолжить работу в режиме ""Только чтение""?", MessageBoxButtons.YesNo) = DialogResult.No Then
+        sUserOfRunningCopy = UserWhoRunCopyApp()
+        If sUserOfRunningCopy.Length > 0 Then
+            If MessExcl(APP_ALREADY_RUN_BY_USER & sUserOfRunningCopy.ToLower() & "." & vbNewLine _
+                 & CONTINUE_READ_ONLY, MessageBoxButtons.YesNo) = DialogResult.No Then
 
                 Me.Close()
                 Exit Sub
@@ -111,14 +108,14 @@ Partial Public Class frmMain
         End If
         Me.Text = AppTitle()
 
-        tsbAppVer.Text = СURR_VER_SW & sSWVer ' Версия SolidWorks
+        tsbAppVer.Text = CURR_VER_SW & sSWVer ' Версия SolidWorks
         Call ComboBoxProjDropDownHeight()
 
         ' запуск поиска после загрузки программы если включена галочка или по запросу
         If Not mbAutoFind Then
             ' The question is asked only when auto-find is off. When it is on, the search runs
             ' anyway.
-            lResult = MessQues("Поиск ссылок ""сразу после загрузки""" & vbNewLine _
+            bFindAnyway = MessQues("Поиск ссылок ""сразу после загрузки""" & vbNewLine _
                              & "отключен в настройках." & vbNewLine _
                              & vbNewLine _
                              & "Не смотря на это, выполнить поиск?", MessageBoxButtons.YesNo) = DialogResult.Yes
@@ -228,7 +225,7 @@ Partial Public Class frmMain
         Me.Show()
         Me.Select()
 
-        If mbAutoFind Or lResult Then Call FindFilesAndRefs()
+        If mbAutoFind Or bFindAnyway Then Call FindFilesAndRefs()
 
         ' Cleared only after the search, so moves and resizes during startup are not saved.
         mbLoad = False
@@ -263,7 +260,7 @@ Partial Public Class frmMain
         End Try
         gbMainMove = False
 
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
         gbMainMove = True
         Call ComboBoxProjDropDownHeight()

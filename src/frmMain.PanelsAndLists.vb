@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
     Private Sub chkConsWithFileName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkConsWithFileName.CheckedChanged
         Dim chk As CheckBox = sender
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         FillingListViewConsOrRefs2(lvCons)
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class frmMain
         ' Checked filters show in regular type and unchecked ones in bold.
         chk.Font = IIf(chk.Checked, New Font(chk.Font, FontStyle.Regular), New Font(chk.Font, FontStyle.Bold))
 
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
         Select Case True
             Case chk Is chkAllCons
@@ -186,7 +186,7 @@ Partial Public Class frmMain
     Private Sub chkRefs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExistsRefs.CheckedChanged, chkMissingRefs.CheckedChanged, chkFilesSw.CheckedChanged, chkFilesNoSW.CheckedChanged
         Dim chk As CheckBox = sender
         chk.Font = IIf(chk.Checked, New Font(chk.Font, FontStyle.Regular), New Font(chk.Font, FontStyle.Bold))
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
         FillingListViewConsOrRefs2(lvRefs)
     End Sub
 
@@ -246,7 +246,7 @@ Partial Public Class frmMain
 
         If mbGoToFold Then Exit Sub
         If mbSelectProject Then Exit Sub
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
 
         Dim cb As ComboBox, i As Integer, lv As ListView, sPath As String
@@ -270,7 +270,7 @@ Partial Public Class frmMain
 
     Private Sub cbLastDirs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbLastDirsL.SelectedIndexChanged, cbLastDirsR.SelectedIndexChanged
 
-        If MyBaseLoad() Then Exit Sub
+        If IsLoadingOrHidden() Then Exit Sub
 
     End Sub
 
@@ -618,7 +618,7 @@ Partial Public Class frmMain
         mnuFileShowRefer.Visible = bIsSW
         popupFileShowRefer.Visible = bIsSW
 
-        If MyBaseLoad() Then Return False
+        If IsLoadingOrHidden() Then Return False
         ' Exit Function returns False, leaving every command disabled during the replace check.
         If mbReplaceCheck Then Exit Function
 
@@ -835,7 +835,7 @@ Partial Public Class frmMain
 
         ' The flag is set only after the move/rename exit and is cleared at Zzz on every later
         ' path, including after an exception.
-        mbListViewItemSlect = True
+        mbListViewItemSelect = True
 
         Try
             If lv Is Nothing OrElse lv.SelectedItems.Count = 0 Then GoTo Zzz
@@ -851,7 +851,7 @@ Partial Public Class frmMain
 
                     ShowRelativePath(sFFN, .ImageKey)
 
-                    If MyBaseLoad() Then GoTo Zzz
+                    If IsLoadingOrHidden() Then GoTo Zzz
 
                     FillingListViewUsingAndRefs()
                 End If
@@ -862,7 +862,7 @@ Partial Public Class frmMain
         End Try
 
 Zzz:
-        mbListViewItemSlect = False
+        mbListViewItemSelect = False
 
     End Sub
 

@@ -13,7 +13,6 @@ Partial Public Class frmMain
         gsPathDATA = ""
 
         gsProjectsPath = GetSetting(gsAppName, "Settings", PROJECTS_PATH, gsAppDir)
-        Dim nn As Integer
         ' The first matching case wins, so the folder the program runs from outranks the saved
         ' projects path, and both of its cases also replace that path.
         Select Case True
@@ -38,13 +37,11 @@ Partial Public Class frmMain
         mbStartInCenter = GetSetting(gsAppName, "Settings", START_IN_CENTER, "1").Equals("1")
         mbStartWithLastDirs = GetSetting(gsAppName, "Settings", START_WITH_LAST_DIRS, "1").Equals("1")
         msLastDirL = GetSetting(gsAppName, "Settings", LAST_DIR_LEFT, "")
-        nn = msLastDirL.Length
         ' Last folders are kept relative to the projects path; one leading backslash is removed so
         ' the value is joined under that path.
-        If nn > 0 AndAlso msLastDirL.IndexOf("\"c) = 0 Then msLastDirL = msLastDirL.Substring(1)
+        If msLastDirL.IndexOf("\"c) = 0 Then msLastDirL = msLastDirL.Substring(1)
         msLastDirR = GetSetting(gsAppName, "Settings", LAST_DIR_RIGHT, "")
-        nn = msLastDirR.Length
-        If nn > 0 AndAlso msLastDirR.IndexOf("\"c) = 0 Then msLastDirR = msLastDirR.Substring(1)
+        If msLastDirR.IndexOf("\"c) = 0 Then msLastDirR = msLastDirR.Substring(1)
         msLastActivePanelName = GetSetting(gsAppName, "Settings", LAST_ACTIVE_PANEL_NAME, LV_L)
         mbSplitFiftyFifty = GetSetting(gsAppName, "Settings", SPLIT_50_50, "1").Equals("1")
         mbRequestToWorkingMode = GetSetting(gsAppName, "Settings", REQUEST_TO_WORKING_MODE, "1").Equals("1")
@@ -135,7 +132,7 @@ Partial Public Class frmMain
     Private Sub mnuSettsGoToNewFold_Click(sender As System.Object, e As System.EventArgs) Handles mnuSettsGoToNewFold.Click
     End Sub
 
-    Private Sub mnuShowHiddenSWFiles_Click(sender As System.Object, e As System.EventArgs) Handles mnuSettsShowHiddenSWFiles.Click
+    Private Sub mnuSettsShowHiddenSWFiles_Click(sender As System.Object, e As System.EventArgs) Handles mnuSettsShowHiddenSWFiles.Click
     End Sub
 
     Private Sub mnuSettsShowOnlySWFiles_Click(sender As System.Object, e As System.EventArgs) Handles mnuSettsShowOnlySWFiles.Click
@@ -144,7 +141,7 @@ Partial Public Class frmMain
     Private Sub tsbShowAllFiles_Click(sender As System.Object, e As System.EventArgs) Handles tsbShowAllFiles.Click
     End Sub
 
-    Private Sub tsbPreview_Click(sender As System.Object, e As System.EventArgs) Handles tsbShowImage.Click
+    Private Sub tsbShowImage_Click(sender As System.Object, e As System.EventArgs) Handles tsbShowImage.Click
     End Sub
 
     Private Sub lblR_Click(sender As System.Object, e As System.EventArgs) Handles lblR.Click

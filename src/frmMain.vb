@@ -61,7 +61,7 @@ Partial Public Class frmMain
     Private Const SUB_DESI As Integer = 8
 
     '================ Фильтры для выбора ссылки =======================
-    Private Const СURR_VER_SW As String = "Текущая версия SolidWorks "
+    Private Const CURR_VER_SW As String = "Текущая версия SolidWorks "
     Private Const SELECT_NEW_REFERENCE As String = "Выбор новой ссылки"
     ''' <summary>
     ''' FileDialog.Filter text takes "description|pattern" pairs; two filters joined need a "|"
@@ -136,7 +136,7 @@ Partial Public Class frmMain
     Private Const ALREADY_EXIST As String = "уже существует"
     Private Const REFERENCE_NOT_REPLACED As String = "Ссылка не заменена"
     Private Const APP_RUN_BY_USER As String = "Программа запущена пользователем"
-    Private Const APP_RUN_BY_YSER As String = "Программа уже запущена пользователем "
+    Private Const APP_ALREADY_RUN_BY_USER As String = "Программа уже запущена пользователем "
     Private Const CONTINUE_READ_ONLY As String = "Во избежание ошибок не допускается" & ControlChars.NewLine & _
                                                  "запуск более одного экземпляра программы." & ControlChars.NewLine & _
                                                  ControlChars.NewLine & _
@@ -147,7 +147,7 @@ Partial Public Class frmMain
     Private Const REFS_FOR_FOLDS_OFF As String = "Показ ссылок для папок отключен в настройках"
 
     Private Const BACKUPING_CONTAINER_3P As String = "Резервирование контейнера ..."
-    Private Const DELETING_BACKUP_COPYES_3P As String = "Удаление резервных копий ..."
+    Private Const DELETING_BACKUP_COPIES_3P As String = "Удаление резервных копий ..."
     Private Const RESTORE_CONTAINERS_3P As String = "Восстановление контейнеров ..."
     Private Const CHECKING_REF_REPLACE_3P As String = "Проверка замены ссылки ..."
     Private Const COPYING_FILE_3P As String = "Копирование файла ..."
@@ -218,7 +218,7 @@ Partial Public Class frmMain
     Private Const PATH_NOT_FOUND As String = "Путь к Папке проектов не найден"
     Private Const FOLDER_NOT_FOUND As String = "Не найдена папка: "
     Private Const INVALID_ENTRY_NAME As String = "Недопустимое имя "
-    Private Const ATTENSION As String = "Внимание! Отмечены не все виды контейнеров." & ControlChars.NewLine & _
+    Private Const ATTENTION As String = "Внимание! Отмечены не все виды контейнеров." & ControlChars.NewLine & _
                                         "Ссылка в контейнере, отсутствующем в списке," & ControlChars.NewLine & _
                                         "не будет заменена." & ControlChars.NewLine & _
                                         ControlChars.NewLine & _

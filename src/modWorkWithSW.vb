@@ -18,19 +18,19 @@ Module modWorkWithSW
 
     Public Const EXT_IPJ = ".ipj"
 
-    Private Const DIFFERENT_VERIONS As String = _
+    Private Const DIFFERENT_VERSIONS As String = _
         "Текущая версия Autodesk Inventor не соответствует" & vbNewLine & _
         "версии Autodesk Inventor, в которой был сохранен файл-контейнер." & vbNewLine & _
         "Замена ссылки не возможна."
     Private Const PN_NOT_CHANGE As String = "Невозможно изменить Part Number в файле"
-    Private Const REF_CAN_NOT_REPLCE As String = "Ссылка не может быть заменена."
+    Private Const REF_CAN_NOT_REPLACE As String = "Ссылка не может быть заменена."
     Private Const POSSIBLE_CAUSES As String = _
         "Возможные причины:" & vbNewLine & _
         "1 Файл защищен от записи." & vbNewLine & _
         "2 Текущая версия Autodesk Inventor не соответствует" & vbNewLine & _
         "  версии Autodesk Inventor, в которой был сохранен файл."
     Private Const REF_NOT_FOUND As String = "Ссылка не найдена"
-    Private Const REF_NOT_REPLCED As String = "Невозможно заменить ссылку"
+    Private Const REF_NOT_REPLACED As String = "Невозможно заменить ссылку"
 
     Private Const CONTAINER_LOADING_3P As String = "Загрузка контейнера ..."
     Private Const REPLACE_CHECK_3P As String = "Проверка замены ..."
@@ -159,8 +159,7 @@ Module modWorkWithSW
     Public Function ReferencesReplaced(ByVal ffnCont As String, ByVal ffnRefOld As String, _
         ByVal ffnRefNew As String, Optional ByVal bReplaceCheck As Boolean = False) As Integer
 
-        Dim iTo_do As Integer = 0
-        Dim iIndex As Integer
+        Dim iReplaced As Integer = 0
 
         ' An empty old reference means a check run, and the status text differs.
         MainStatus(IIf(ffnRefOld.Length > 0, CONTAINER_LOADING_3P, REPLACE_CHECK_3P))
@@ -193,11 +192,9 @@ Module modWorkWithSW
                 ' A count of zero returns -1, so callers can tell a container with no references
                 ' from one where nothing was replaced (0). An error from the count is ignored and
                 ' the list is still read.
-                iIndex = goSW.GetDocumentDependenciesCount(ffnCont, 0, 0)
-                If iIndex = 0 Then
+                If goSW.GetDocumentDependenciesCount(ffnCont, 0, 0) = 0 Then
                     'У файла нет ссылок
-                    iTo_do = -1
-                    Return iTo_do
+                    Return -1
                 End If
 
             Catch ex As Exception
@@ -208,8 +205,7 @@ Module modWorkWithSW
             Try
                 oDependencies = goSW.GetDocumentDependencies2(ffnCont, False, False, False)
             Catch ex As Exception
-                iTo_do = 0
-                Return iTo_do
+                Return 0
             End Try
 
             ' Return Nothing from an Integer function gives 0.
@@ -227,7 +223,7 @@ Module modWorkWithSW
                 If String.Compare(sDependency, ffnRefNew, True) = 0 Then
                     'В контейнере уже есть ссылка на файл, на который следует заменить искомую
                     iFindRefNum += 1
-                    iTo_do += 1
+                    iReplaced += 1
                 ElseIf String.Compare(sDependency, ffnRefOld, True) = 0 Then
 
                     'В контейнере есть искомая ссылка
@@ -235,7 +231,7 @@ Module modWorkWithSW
                     If ffnRefNew.Length > 0 Then
                         'Заменить искомую ссылку на новую
                         If goSW.ReplaceReferencedDocument(ffnCont, ffnRefOld, ffnRefNew) Then
-                            iTo_do += 1
+                            iReplaced += 1
                         Else
                             Const REN_MOVE_IS_NOT_POSSIBLE As String = _
                                 "Переименование/перемещение не возможно" & vbNewLine & _
@@ -266,7 +262,7 @@ Module modWorkWithSW
                    FOLLOWING_REFS_FOUND & vbNewLine & sbRefAll.ToString, MessageBoxButtons.OK)
             End If
 
-            If iTo_do <> 0 Then
+            If iReplaced <> 0 Then
 
                 'Сохранение контейнера
                 MainStatus(CONTAINER_SAVING_3P)
@@ -274,14 +270,14 @@ Module modWorkWithSW
                 ' Only a container open in this session is reloaded and saved. The same count is
                 ' returned whether or not the save succeeds.
                 If IsFileOpen(ffnCont) Then
-                    If ContainerReloadAndSave(ffnCont) Then Return iTo_do
+                    If ContainerReloadAndSave(ffnCont) Then Return iReplaced
                 End If
 
             End If
 
         End If
 
-        Return iTo_do
+        Return iReplaced
 
     End Function
 
@@ -325,11 +321,11 @@ Module modWorkWithSW
 
     Public Function ReferencesOLEDeleted(ByVal ffnCont As String, ByVal ffnRefOLE As String) As Integer
 
-        Dim iTo_do As Integer = 0
+        Dim iDeleted As Integer = 0
 
         If AppExit() Then Exit Function
 
-        If iTo_do <> 0 Then
+        If iDeleted <> 0 Then
         End If
 
     End Function
