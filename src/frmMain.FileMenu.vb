@@ -60,23 +60,23 @@ Partial Public Class frmMain
 
         ' there were files in the list
         ' --------------------------------------
-        Dim iEnd As Integer = -1
+        Dim iEnd As Integer = MINUS_1
         ' The array is sized to the whole list and trimmed once the number of matches is known.
         ReDim mArrSwFiles(arrLstFiles.GetUpperBound(0))
-        Dim arrProjectsPaths() As String
+        Dim arrProjectNames() As String
 
         Try
 
             ' search SolidWorks files
             '
 
-            Dim SearchMask As String = LikeLiteral(gsProjectsPath) & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+            Dim sSearchMask As String = LikeLiteral(gsProjectsPath) & "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
             Dim file As String
 
             For Each file In arrLstFiles
                 ' The bracket classes make the extension match case-insensitive; files outside
                 ' gsProjectsPath never match because the mask starts with it.
-                If file Like SearchMask Then
+                If file Like sSearchMask Then
                     iEnd += 1
                     mArrSwFiles(iEnd) = file
                 End If
@@ -84,9 +84,9 @@ Partial Public Class frmMain
 
             mProjectsPaths = Directory.GetDirectories(gsProjectsPath, "*", SearchOption.TopDirectoryOnly)
             Dim iEndProjects As Integer = mProjectsPaths.GetUpperBound(0)
-            ReDim arrProjectsPaths(iEndProjects)
+            ReDim arrProjectNames(iEndProjects)
             For i = 0 To iEndProjects
-                arrProjectsPaths(i) = Path.GetFileName(mProjectsPaths(i))
+                arrProjectNames(i) = Path.GetFileName(mProjectsPaths(i))
             Next
 
             cbPjL.Items.Clear()
@@ -94,7 +94,7 @@ Partial Public Class frmMain
             Dim project As String
             cbPjR.BeginUpdate()
             cbPjL.BeginUpdate()
-            For Each project In arrProjectsPaths
+            For Each project In arrProjectNames
                 ' In a single-line If both statements after Then belong to the condition, so the
                 ' two combo boxes always receive the same entries.
                 If Not project Is Nothing Then cbPjL.Items.Add(project) : cbPjR.Items.Add(project)
@@ -117,11 +117,11 @@ Partial Public Class frmMain
         lvCons.Sorting = SortOrder.None
         lvRefs.Sorting = SortOrder.None
 
-        Dim con1 As ListViewItem = lvCons.Items.Add("Поиск контейнеров ... ")
-        Dim con2 As ListViewItem = lvCons.Items.Add("Время поиска      ")
+        Dim lviConsFound As ListViewItem = lvCons.Items.Add("Поиск контейнеров ... ")
+        Dim lviConsTime As ListViewItem = lvCons.Items.Add("Время поиска      ")
 
-        Dim ref1 As ListViewItem = lvRefs.Items.Add("Поиск ссылок ... ")
-        Dim ref2 As ListViewItem = lvRefs.Items.Add("Время поиска      ")
+        Dim lviRefsFound As ListViewItem = lvRefs.Items.Add("Поиск ссылок ... ")
+        Dim lviRefsTime As ListViewItem = lvRefs.Items.Add("Время поиска      ")
 
         Dim logErrors As New StringBuilder
 
@@ -130,13 +130,13 @@ Partial Public Class frmMain
         ' The list is sorted case-insensitively in the current culture before the search; copied
         ' files are inserted with the same comparer.
         Array.Sort(mArrSwFiles, StringComparer.CurrentCultureIgnoreCase)
-        FindReferences(mArrSwFiles, mArrSwPnums, mArrSwCons, mArrSwRefs, con1, con2, ref1, ref2, logErrors)
+        FindReferences(mArrSwFiles, mArrSwPnums, mArrSwCons, mArrSwRefs, lviConsFound, lviConsTime, lviRefsFound, lviRefsTime, logErrors)
         ' If the application is closing, the rest of the load is skipped.
         If AppExit() Then GoTo PathEndPoint
 
         If mbShowSearchReport Then
             If logErrors.Length > 0 Then
-                MessExcl("Нет возможности получить данные из файлов:" & vbNewLine & logErrors.ToString, MessageBoxButtons.OK)
+                MessExcl(NOT_DATA_FROM_FILES & vbNewLine & logErrors.ToString, MessageBoxButtons.OK)
             End If
         End If
 
@@ -163,10 +163,10 @@ PathEndPoint:
     Private Sub mnuFile_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile.DropDownOpening
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then
+        Dim ffnSelected As String = String.Empty
+        If ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then
             FileSubMenusEnabled(lvFocus)
         End If
     End Sub
@@ -174,10 +174,10 @@ PathEndPoint:
     Private Sub popupFile_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles popupFile.Opening
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then
+        Dim ffnSelected As String = String.Empty
+        If ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then
             FileSubMenusEnabled(lvFocus)
         End If
     End Sub
@@ -192,8 +192,7 @@ PathEndPoint:
 
     Private Sub mnuFileOpenFold_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileOpenFold.Click, popupFileOpenFold.Click
 
-        Dim cmnu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-        ExplorerOpen(cmnu.Tag)
+        ExplorerOpen(CType(sender, ToolStripMenuItem).Tag)
     End Sub
 
     Private Sub mnuFileShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
@@ -210,8 +209,7 @@ PathEndPoint:
             End If
         End With
         Dim sBrowse As String = sender.Tag
-        Dim sBrowseDir As String = Path.GetDirectoryName(sBrowse)
-        GoToDirectory(lv, sBrowseDir, False)
+        GoToDirectory(lv, Path.GetDirectoryName(sBrowse), False)
         ' Panel items are keyed by their full path, so Find locates the file by key.
         Dim lvis() As ListViewItem = lv.Items.Find(sBrowse, False)
         If (Not lvis Is Nothing) AndAlso (lvis.Length > 0) Then
@@ -245,19 +243,18 @@ PathEndPoint:
 
         Dim lvFocus As ListView = Nothing
 
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
+        Dim ffnSelected As String = String.Empty
 
-        Dim box As Boolean = ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther)
-        If Not box Then Exit Sub
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
-        Dim entryName1 As String = InputEntryName(INPUT_FILE_NAME, projsPath)
+        Dim sNewName As String = InputEntryName(INPUT_FILE_NAME, sSelectedText)
 
         ' An empty name means the dialog was cancelled; the same name, ignoring case, means there
         ' is nothing to change.
-        If entryName1.Length = 0 Then Exit Sub
-        If entryName1.Equals(projsPath, StringComparison.CurrentCultureIgnoreCase) Then Exit Sub
+        If sNewName.Length = 0 Then Exit Sub
+        If sNewName.Equals(sSelectedText, StringComparison.CurrentCultureIgnoreCase) Then Exit Sub
 
         ' The flag and the disabled check boxes cover the whole move or rename and are restored
         ' right after it.
@@ -265,7 +262,7 @@ PathEndPoint:
         Cursor = Cursors.WaitCursor
         Refresh()
         CheckBoxesConsRefsEnabled(False)
-        MoveRenameEntries(lvFocus, entryName1, Nothing)
+        MoveRenameEntries(lvFocus, sNewName, Nothing)
         mbMoveRename = False
         Cursor = Cursors.Default
         CheckBoxesConsRefsEnabled(True)
@@ -275,31 +272,28 @@ PathEndPoint:
 
     Private Sub mnuFileCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileCopy.Click, popupFileCopy.Click
 
-        Dim prjs_path2 As String = String.Empty
-        Dim prjs_path_named As String
-        Dim prjs_path3 As String = String.Empty
-        Dim prjs_path_new As String = String.Empty
-        Dim lv1 As ListView = Nothing
-        Dim lv2 As ListView = Nothing
+        Dim sSelectedText As String = String.Empty
+        Dim ffnSelected As String = String.Empty
+        Dim ffnNew As String = String.Empty
+        Dim lvFocus As ListView = Nothing
+        Dim lvOther As ListView = Nothing
 
-        Dim box As Boolean = ListViewFocused(lv1, prjs_path2, lv2, prjs_path3)
-        If Not box Then Exit Sub
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
-        Dim prjs_titl_new As String = InputEntryName(INPUT_FILE_NAME, prjs_path2)
-        If prjs_titl_new.Length = 0 Then Exit Sub
+        Dim sNewName As String = InputEntryName(INPUT_FILE_NAME, sSelectedText)
+        If sNewName.Length = 0 Then Exit Sub
 
         ' The target folder is the Name of the first item of the other panel; PathCombine treats
         ' it as a directory.
-        Dim prjs_dir_new As String = lv2.Items(0).Name
+        Dim sDirNew As String = lvOther.Items(0).Name
         ' The new name keeps the extension of the source file. For example, "A1" typed for a
-        ' source "x.sldprt" gives "A1.sldprt" in prjs_dir_new.
-        prjs_path_named = prjs_titl_new & Path.GetExtension(prjs_path3)
-        prjs_path_new = PathCombine(prjs_dir_new, prjs_path_named)
+        ' source "x.sldprt" gives "A1.sldprt" in sDirNew.
+        ffnNew = PathCombine(sDirNew, sNewName & Path.GetExtension(ffnSelected))
 
         ' The copy is refused when the target already exists, so an existing file is never
         ' overwritten.
-        If FileExists(prjs_path_new, False) Then
-            MessExcl("Файл с именем" & vbNewLine & prjs_titl_new & vbNewLine & "уже существует", MessageBoxButtons.OK)
+        If FileExists(ffnNew, False) Then
+            MessExcl(FILE_WITH_NAME & vbNewLine & sNewName & vbNewLine & ALREADY_EXIST, MessageBoxButtons.OK)
             Exit Sub
         End If
 
@@ -309,9 +303,9 @@ PathEndPoint:
 
         CheckBoxesConsRefsEnabled(False)
 
-        If Not FileCopy(prjs_path3, prjs_path_new, False) Then
+        If Not FileCopy(ffnSelected, ffnNew, False) Then
             MessExcl("Файл не скопирован в папку" & vbNewLine & _
-                     prjs_dir_new & vbNewLine & _
+                     sDirNew & vbNewLine & _
                      "Провертье права доступа.", MessageBoxButtons.OK)
         Else
 
@@ -320,65 +314,60 @@ PathEndPoint:
 
             ' update mArrSwFiles and mArrSwPnums arrays
             '
-            Dim sPart_number As String = PartNumberFromSwFiles(prjs_path3)
+            Dim sPartNumber As String = PartNumberFromSwFiles(ffnSelected)
             ' mArrSwFiles and mArrSwPnums are parallel arrays. Both grow by one here, and the
             ' two-array Array.Sort reorders the part numbers together with the paths, so index k
             ' of each still belongs to the same file.
             ReDim Preserve mArrSwFiles(mArrSwFiles.GetUpperBound(0) + 1)
-            mArrSwFiles(mArrSwFiles.GetUpperBound(0)) = prjs_path_new
+            mArrSwFiles(mArrSwFiles.GetUpperBound(0)) = ffnNew
             ReDim Preserve mArrSwPnums(mArrSwPnums.GetUpperBound(0) + 1)
-            mArrSwPnums(mArrSwPnums.GetUpperBound(0)) = sPart_number
+            mArrSwPnums(mArrSwPnums.GetUpperBound(0)) = sPartNumber
             ' This is the same comparer used when the list is first loaded, so the array order
             ' stays consistent for later lookups.
             Array.Sort(mArrSwFiles, mArrSwPnums, StringComparer.CurrentCultureIgnoreCase)
 
             ' update containers and references arrays
             '
-            UpdateArraysConsRefs(prjs_path3, prjs_path_new, "", "", True)
+            UpdateArraysConsRefs(ffnSelected, ffnNew, "", "", True)
 
             ' update files list
             '
-            Dim sDateSizePath As String = DateSizePath(prjs_path3)
-            UpdateArrayFilesListNew(sDateSizePath, String.Empty, String.Empty, String.Empty, prjs_path_new)
+            Dim sDateSizePath As String = DateSizePath(ffnSelected)
+            UpdateArrayFilesListNew(sDateSizePath, String.Empty, String.Empty, String.Empty, ffnNew)
             FileWriteProjectsPathTXT()
 
             ' messaging in the log file
             '
-            FileLogAppend("Копирование файла  " & prjs_path3 & "  ==>  " & prjs_path_new)
+            FileLogAppend("Копирование файла  " & ffnSelected & "  ==>  " & ffnNew)
 
             ' fill in refreshed lists
             '
-            Dim item_index1 As Integer = lv2.TopItem.Index
-            Dim lvTmp As ListView
+            Dim iTopIndexOther As Integer = lvOther.TopItem.Index
             If lvL.Items(0).Name.Equals(lvR.Items(0).Name, StringComparison.CurrentCultureIgnoreCase) Then
-                Dim item_index2 As Integer = lv1.TopItem.Index
-                FillingPanels(prjs_dir_new, lvL, prjs_dir_new, lvR)
-                lvTmp = lv1
-                With lvTmp
-                    .Items(lv1.Items.Count - 1).EnsureVisible()
+                Dim iTopIndexFocus As Integer = lvFocus.TopItem.Index
+                FillingPanels(sDirNew, lvL, sDirNew, lvR)
+                With lvFocus
+                    .Items(.Items.Count - 1).EnsureVisible()
                     ' The other panel shows the same folder and was refilled as well, so its
                     ' scroll position is restored in the same way.
-                    .Items(item_index2).EnsureVisible()
+                    .Items(iTopIndexFocus).EnsureVisible()
                 End With
-                lvTmp = Nothing
             Else
-                FillingPanels(prjs_dir_new, lv2, String.Empty, Nothing)
+                FillingPanels(sDirNew, lvOther, String.Empty, Nothing)
             End If
 
-            lvTmp = lv2
-            With lvTmp
-                .Items(lv2.Items.Count - 1).EnsureVisible()
+            With lvOther
+                .Items(.Items.Count - 1).EnsureVisible()
                 ' Scrolling to the last item first and then to the saved top item brings that item
                 ' back to the top of the view after refilling, not just somewhere inside it.
-                .Items(item_index1).EnsureVisible()
+                .Items(iTopIndexOther).EnsureVisible()
                 ' Items are keyed by full path, so the new copy is found by its path.
-                If prjs_path_new.Length > 0 Then
-                    .Items(prjs_path_new).Focused = True
-                    .Items(prjs_path_new).Selected = True
+                If ffnNew.Length > 0 Then
+                    .Items(ffnNew).Focused = True
+                    .Items(ffnNew).Selected = True
                 End If
                 .Select()
             End With
-            lvTmp = Nothing
 
             Refresh()
 
@@ -398,25 +387,24 @@ PathEndPoint:
 
         If Not ReplaceContinue() Then Exit Sub
 
-        Dim lv1 As ListView = Nothing
-        Dim lv2 As ListView = Nothing
+        Dim lvFocus As ListView = Nothing
+        Dim lvOther As ListView = Nothing
 
-        Dim tmp1 As String = String.Empty
-        Dim prjs_path1 As String = String.Empty
-        Dim box As Boolean = ListViewFocused(lv1, prjs_path1, lv2, tmp1)
-        If Not box Then Exit Sub
+        Dim ffnSelected As String = String.Empty
+        Dim sSelectedText As String = String.Empty
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
-        Dim entryName1 As String = prjs_path1
+        Dim sNewName As String = sSelectedText
         If sender Is mnuFileMoveRequest Or sender Is popupFileMoveRequest Then
-            entryName1 = InputEntryName(INPUT_FILE_NAME_AFTER_MOVE, prjs_path1)
+            sNewName = InputEntryName(INPUT_FILE_NAME_AFTER_MOVE, sSelectedText)
         End If
-        If entryName1.Length = 0 Then Exit Sub
+        If sNewName.Length = 0 Then Exit Sub
 
         mbMoveRename = True
 
         Cursor = Cursors.WaitCursor
         CheckBoxesConsRefsEnabled(False)
-        MoveRenameEntries(lv1, entryName1, lv2)
+        MoveRenameEntries(lvFocus, sNewName, lvOther)
 
         mbMoveRename = False
 
@@ -439,27 +427,27 @@ PathEndPoint:
 
     Private Sub mnuFileDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileDelete.Click, popupFileDelete.Click
 
-        Dim projsPath As String = String.Empty
+        Dim ffnSelected As String = String.Empty
         Dim lvFocus As ListView = Nothing
-        Dim projsPathFocus As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        If Not ListViewFocused(lvFocus, projsPathFocus, lvOther, projsPath) Then Exit Sub
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
         Cursor = Cursors.WaitCursor
         CheckBoxesConsRefsEnabled(False)
 
         Dim arrDeletedFiles() As String = Nothing
 
-        If FileExists(projsPath, False) Then
+        If FileExists(ffnSelected, False) Then
             ' If the user declines or deletion fails, no arrays, lists or logs are touched.
-            If Not FileDelete(projsPath, True, gbRequestToDelete) Then GoTo PathEndPoint
+            If Not FileDelete(ffnSelected, True, gbRequestToDelete) Then GoTo PathEndPoint
             ReDim arrDeletedFiles(0)
-            arrDeletedFiles(0) = projsPath
+            arrDeletedFiles(0) = ffnSelected
         Else
             ' Directory contents are collected before the directory is deleted, because they can
             ' no longer be listed afterwards.
-            arrDeletedFiles = Directory.GetFiles(projsPath, "*.sld???", SearchOption.AllDirectories)
-            If Not DirectoryDelete(projsPath, True, True, gbRequestToDelete) Then GoTo PathEndPoint
+            arrDeletedFiles = Directory.GetFiles(ffnSelected, "*.sld???", SearchOption.AllDirectories)
+            If Not DirectoryDelete(ffnSelected, True, True, gbRequestToDelete) Then GoTo PathEndPoint
         End If
 
         If ArrayIsEmpty(arrDeletedFiles) Then GoTo PathListsUpdate
@@ -483,15 +471,14 @@ PathEndPoint:
         ' SolidWorks file was among the deleted entries.
         If bFileDeleted Then
             FileWriteProjectsPathTXT()
-            FileLogAppend("Удаление файла  " & projsPath)
+            FileLogAppend("Удаление файла  " & ffnSelected)
         End If
 
 PathListsUpdate:
 
-        Dim lvFocus2 As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        projsPathFocus = String.Empty
-        ListViewFocused(lvFocus, projsPathFocus, lvFocus2, projsPathOther)
+        Dim ffnSelectedNow As String = String.Empty
+        sSelectedText = String.Empty
+        ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelectedNow)
 
         ' remove the deleted files from the list
         '
@@ -501,7 +488,7 @@ PathListsUpdate:
             If (.Items.Count = 1) And (focusedItemIndex = 0) Then
 
             Else
-                projsPath = .FocusedItem.Name
+                ffnSelected = .FocusedItem.Name
                 .FocusedItem.Remove()
 
                 ' When the removed item was the last one, focus moves back one. For example, with
@@ -514,11 +501,11 @@ PathListsUpdate:
             End If
         End With
 
-        If Not (lvFocus2 Is Nothing) Then
+        If Not (lvOther Is Nothing) Then
             ' If both panels show the same folder, the entry is removed from the other panel as
             ' well, by its path key.
-            If lvFocus.Items(0).Name = lvFocus2.Items(0).Name Then
-                lvFocus2.Items(projsPath).Remove()
+            If lvFocus.Items(0).Name = lvOther.Items(0).Name Then
+                lvOther.Items(ffnSelected).Remove()
             End If
         End If
 
@@ -528,8 +515,8 @@ PathListsUpdate:
         For Each item In lvFocus.Items
             item.SubItems(6).Text = UsedOrUnused(item.Name)
         Next
-        If Not (lvFocus2 Is Nothing) Then
-            For Each item In lvFocus2.Items
+        If Not (lvOther Is Nothing) Then
+            For Each item In lvOther.Items
                 item.SubItems(6).Text = UsedOrUnused(item.Name)
             Next
         End If
@@ -552,10 +539,10 @@ PathEndPoint:
     Private Sub mnuFileNameToPnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileNameToPnum.Click, popupFileNameToPnum.Click
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+        Dim ffnSelected As String = String.Empty
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
         SetPartsNumbers(lvFocus, Nothing)
         ListViewItemSelect(lvFocus)
@@ -566,46 +553,46 @@ PathEndPoint:
         If Not ReplaceContinue() Then Exit Sub
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+        Dim ffnSelected As String = String.Empty
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
-        Dim prjs_pathListName As String = FileNameFromPartNumber(lvFocus)
+        Dim sNewName As String = FileNameFromPartNumber(lvFocus)
 
-        MoveRenameEntries(lvFocus, prjs_pathListName, Nothing)
+        MoveRenameEntries(lvFocus, sNewName, Nothing)
     End Sub
 
     Private Sub mnuFileEditPnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileEditPnum.Click, popupFileEditPnum.Click
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+        Dim ffnSelected As String = String.Empty
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
         If lvFocus.FocusedItem Is Nothing Then Exit Sub
 
-        Dim prjs_pathListNumberNew As String
+        Dim sPnumNew As String
         ' The bullet marker is stripped, so the user edits only the bare part number.
-        Dim prjs_pathListNumber As String = lvFocus.FocusedItem.SubItems(5).Text.Replace("•", "")
+        Dim sPnumOld As String = lvFocus.FocusedItem.SubItems(5).Text.Replace("•", "")
 
-        prjs_pathListNumberNew = InputBox(INPUT_PART_NUMBER, "Брагин Коммандер 2 " & gsAppVer, prjs_pathListNumber)
+        sPnumNew = InputBox(INPUT_PART_NUMBER, "Брагин Коммандер 2 " & gsAppVer, sPnumOld)
 
         ' InputBox returns an empty string on Cancel, so an empty entry cannot clear a part number
         ' here; the delete command passes "" for that.
-        If prjs_pathListNumberNew.Length = 0 Then Exit Sub
-        If prjs_pathListNumberNew.Equals(prjs_pathListNumber) Then Exit Sub
+        If sPnumNew.Length = 0 Then Exit Sub
+        If sPnumNew.Equals(sPnumOld) Then Exit Sub
 
-        SetPartsNumbers(lvFocus, prjs_pathListNumberNew)
+        SetPartsNumbers(lvFocus, sPnumNew)
     End Sub
 
     Private Sub mnuFileDeletePnum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileDeletePnum.Click, popupFileDeletePnum.Click
 
         Dim lvFocus As ListView = Nothing
-        Dim projsPath As String = String.Empty
+        Dim sSelectedText As String = String.Empty
         Dim lvOther As ListView = Nothing
-        Dim projsPathOther As String = String.Empty
-        If Not ListViewFocused(lvFocus, projsPath, lvOther, projsPathOther) Then Exit Sub
+        Dim ffnSelected As String = String.Empty
+        If Not ListViewFocused(lvFocus, sSelectedText, lvOther, ffnSelected) Then Exit Sub
 
         ' An empty string asks SetPartsNumbers to remove the part number.
         SetPartsNumbers(lvFocus, "")
@@ -613,31 +600,30 @@ PathEndPoint:
 
     Private Sub mnuFileRefReplace_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileRefReplace.Click, popupFileRefReplace.Click
 
-        ' A focused row is required; lvi1 is used without a Nothing check.
-        Dim lvi1 As ListViewItem = lvRefs.FocusedItem
-        Dim refFull1 As String = lvi1.Name
-        Dim sExten As String = Path.GetExtension(refFull1)
-        Dim refFull2 As String
-        Dim entDir1 As String = lvi1.SubItems(6).Text
+        ' A focused row is required; lviRef is used without a Nothing check.
+        Dim lviRef As ListViewItem = lvRefs.FocusedItem
+        Dim ffnRefOld As String = lviRef.Name
+        Dim sExt As String = Path.GetExtension(ffnRefOld)
+        Dim ffnRefNew As String
+        Dim sContRelPath As String = lviRef.SubItems(6).Text
         ' The two parts are joined without a separator, so the column 6 text must start with one.
-        Dim entFull1 As String = gsProjectsPath & entDir1
-        Dim msg As String
+        Dim ffnCont As String = gsProjectsPath & sContRelPath
 
-        Dim qid1 As ListViewItem
-        Dim file_pnum As String
-        Dim ref_pnum As String
+        Dim lvi As ListViewItem
+        Dim sImageKeySuffix As String
+        Dim sRefPnum As String
         Dim i As Integer
 
         With ofdFile
-            .InitialDirectory = DirectoryExisting(Path.GetDirectoryName(refFull1))
+            .InitialDirectory = DirectoryExisting(Path.GetDirectoryName(ffnRefOld))
             .Title = SELECT_NEW_REFERENCE
-            .FileName = Path.GetFileName(refFull1)
+            .FileName = Path.GetFileName(ffnRefOld)
             ' Extensions other than part and assembly keep the filter from the previous use of the
             ' dialog.
             Select Case True
-                Case sExten Like "*.[sS][lL][dD][pP][rR][tT]"
+                Case sExt Like "*.[sS][lL][dD][pP][rR][tT]"
                     .Filter = FILTER_SLDPRT
-                Case sExten Like "*.[sS][lL][dD][aA][sS][mM]"
+                Case sExt Like "*.[sS][lL][dD][aA][sS][mM]"
                     .Filter = FILTER_SLDASM
             End Select
 
@@ -646,11 +632,9 @@ PathEndPoint:
                 GoTo PathEndPoint
             End If
         End With
-        refFull2 = ofdFile.FileName
+        ffnRefNew = ofdFile.FileName
 
-        msg = "Вы действительно хотите заменить ссылку?"
-
-        If MessQues(msg, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Exit Sub
+        If MessQues("Вы действительно хотите заменить ссылку?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Exit Sub
 
         Cursor = Cursors.WaitCursor
         Refresh()
@@ -659,9 +643,9 @@ PathEndPoint:
 
         ' This is taken before ReferencesReplaced rewrites the file, so it describes the file as
         ' it was before the change.
-        Dim entDateSizePath As String = DateSizePath(entFull1)
+        Dim sContDateSizePath As String = DateSizePath(ffnCont)
 
-        i = ReferencesReplaced(entFull1, refFull1, refFull2, False)
+        i = ReferencesReplaced(ffnCont, ffnRefOld, ffnRefNew, False)
 
         ' ReferencesReplaced returns the number of replaced references; 0 means the file was left
         ' unchanged.
@@ -672,25 +656,25 @@ PathEndPoint:
 
         ' refresh listViews
         '
-        Dim lvSw As ListView = ActivePanel()
-        FillingPanels(lvSw.Items(0).Name, lvSw, String.Empty, Nothing)
+        Dim lvActive As ListView = ActivePanel()
+        FillingPanels(lvActive.Items(0).Name, lvActive, String.Empty, Nothing)
 
         If AppExit() Then GoTo PathEndPoint
 
         ' update arrays Cons, Refs, filesList
         ' and files in list
         '
-        UpdateArraysConsRefs(entFull1, String.Empty, refFull1, refFull2, False)
-        UpdateArrayFilesListNew(entDateSizePath, entFull1, refFull1, refFull2, String.Empty)
+        UpdateArraysConsRefs(ffnCont, String.Empty, ffnRefOld, ffnRefNew, False)
+        UpdateArrayFilesListNew(sContDateSizePath, ffnCont, ffnRefOld, ffnRefNew, String.Empty)
 
         ' logger
         '
-        FileLogAppend("Замена ссылки  " & refFull1 & "  ==>  " & refFull2 & _
-                      "  в файле  " & entFull1)
+        FileLogAppend("Замена ссылки  " & ffnRefOld & "  ==>  " & ffnRefNew & _
+                      "  в файле  " & ffnCont)
 
         ' update pictures and font in panels
         '
-        Dim lvis() As ListViewItem = lvL.Items.Find(refFull2, False)
+        Dim lvis() As ListViewItem = lvL.Items.Find(ffnRefNew, False)
         ' The new target now has at least one user, so only a NOT_USED mark is switched; other
         ' texts are kept.
         If Not ArrayIsEmpty(lvis) Then
@@ -699,7 +683,7 @@ PathEndPoint:
             End With
         End If
 
-        lvis = lvR.Items.Find(refFull2, False)
+        lvis = lvR.Items.Find(ffnRefNew, False)
         If Not ArrayIsEmpty(lvis) Then
             With lvis(0).SubItems(6)
                 If .Text.Equals(NOT_USED) Then .Text = IS_USED
@@ -708,28 +692,28 @@ PathEndPoint:
 
         ' update lvRefs component
         '
-        lvis = lvRefs.Items.Find(refFull1, False)
+        lvis = lvRefs.Items.Find(ffnRefOld, False)
         ' Only rows whose container column matches the edited file are updated, because the same
         ' reference can appear under several containers.
-        For Each qid1 In lvis
-            If qid1.SubItems(6).Text.Equals(entDir1, StringComparison.CurrentCultureIgnoreCase) Then
+        For Each lvi In lvis
+            If lvi.SubItems(6).Text.Equals(sContRelPath, StringComparison.CurrentCultureIgnoreCase) Then
                 If chkExistsRefs.Checked Then
 
-                    file_pnum = CStr(IIf(entFull1 Like "*.[sS][lL][dD][pP][rR][tT]", "base", ""))
-                    ref_pnum = GetPartNumberFromFilesList(refFull2)
+                    sImageKeySuffix = CStr(IIf(ffnCont Like "*.[sS][lL][dD][pP][rR][tT]", "base", ""))
+                    sRefPnum = GetPartNumberFromFilesList(ffnRefNew)
 
-                    With qid1
+                    With lvi
                         .ForeColor = Color.FromKnownColor(KnownColor.WindowText)
                         ' TrimStart drops the dot of the extension. For example, ".sldasm" with
                         ' a part container gives "sldasmbase".
-                        .ImageKey = Path.GetExtension(refFull2).TrimStart("."c) & file_pnum
-                        .Name = refFull2
-                        .SubItems(5).Text = PartNumberForListView(refFull2, CStr(.SubItems(1).Tag), ref_pnum)
-                        .Text = RelativePath(refFull2)
+                        .ImageKey = Path.GetExtension(ffnRefNew).TrimStart("."c) & sImageKeySuffix
+                        .Name = ffnRefNew
+                        .SubItems(5).Text = PartNumberForListView(ffnRefNew, CStr(.SubItems(1).Tag), sRefPnum)
+                        .Text = RelativePath(ffnRefNew)
                     End With
                 Else
-                    i = qid1.Index
-                    qid1.Remove()
+                    i = lvi.Index
+                    lvi.Remove()
                     Try
                         lvRefs.Items(i).Selected = True
                     Catch ex1 As Exception
@@ -754,54 +738,54 @@ PathEndPoint:
         ' Nothing is done while the file list is still loading.
         If IsLoadingOrHidden() Then Exit Sub
 
-        Dim writed As Boolean = False
+        Dim bRemoved As Boolean = False
 
         ' files remove OLE references
         '
-        Dim fileName As String
-        Dim fileFullPath As String
+        Dim ffnRef As String
+        Dim ffnCont As String
         Dim lvi As ListViewItem
-        Dim entDateSizePath As String
+        Dim sContDateSizePath As String
 
         For Each lvi In lvRefs.SelectedItems
 
-            fileName = lvi.Name
+            ffnRef = lvi.Name
 
             ' Rows naming SolidWorks files are skipped; only OLE references are removed here.
-            If fileName Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
+            If ffnRef Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
                 Continue For
             End If
 
-            fileFullPath = gsProjectsPath & lvi.SubItems(6).Text
-            entDateSizePath = DateSizePath(fileFullPath)
+            ffnCont = gsProjectsPath & lvi.SubItems(6).Text
+            sContDateSizePath = DateSizePath(ffnCont)
 
             Refresh()
 
-            If ReferencesOLEDeleted(fileFullPath, fileName) > 0 Then
+            If ReferencesOLEDeleted(ffnCont, ffnRef) > 0 Then
 
                 If AppExit() Then Exit Sub
 
                 ' update of arrays data
                 '
-                UpdateArraysConsRefs(fileFullPath, String.Empty, fileName, String.Empty, False)
-                UpdateArrayFilesListNew(entDateSizePath, fileFullPath, fileName, String.Empty, String.Empty)
+                UpdateArraysConsRefs(ffnCont, String.Empty, ffnRef, String.Empty, False)
+                UpdateArrayFilesListNew(sContDateSizePath, ffnCont, ffnRef, String.Empty, String.Empty)
 
                 ' update of lvRefs component
                 '
                 lvi.Remove()
 
-                FileLogAppend("Удаление ссылки  " & fileName & "  в файле  " & fileFullPath)
+                FileLogAppend("Удаление ссылки  " & ffnRef & "  в файле  " & ffnCont)
                 ' The flag makes the files list be written once after the loop, not once per
                 ' removed reference.
-                If Not writed Then
-                    writed = True
+                If Not bRemoved Then
+                    bRemoved = True
                 End If
             End If
         Next
 
         ' if references were removed write the files list
         '
-        If writed Then FileWriteProjectsPathTXT()
+        If bRemoved Then FileWriteProjectsPathTXT()
 
     End Sub
 

@@ -330,10 +330,10 @@ Module modWorkWithFiles
     ''' sorted distinct containers and references, and a fresh stored list, which is written.
     ''' </summary>
     Public Sub FindReferences(ByVal arrFiles() As String, ByRef arrPnums() As String, ByRef arrCons() As String, ByRef arrRefs() As String, _
-                              ByVal con1 As ListViewItem, ByVal con2 As ListViewItem, ByVal ref1 As ListViewItem, ByVal ref2 As ListViewItem, _
+                              ByVal lviConsFound As ListViewItem, ByVal lviConsTime As ListViewItem, ByVal lviRefsFound As ListViewItem, ByVal lviRefsTime As ListViewItem, _
                               ByVal logErrors As System.Text.StringBuilder)
-        Dim sCon1 As String = con1.Text, sCon2 As String = con2.Text
-        Dim sRef1 As String = ref1.Text, sRef2 As String = ref2.Text
+        Dim sConsFound As String = lviConsFound.Text, sConsTime As String = lviConsTime.Text
+        Dim sRefsFound As String = lviRefsFound.Text, sRefsTime As String = lviRefsTime.Text
         Dim oWatch As Stopwatch = Stopwatch.StartNew
         Dim iCount As Integer = arrFiles.Length
 
@@ -394,10 +394,10 @@ Module modWorkWithFiles
             Next
             If lstRefsOfFile.Count > 0 Then lstCons.Add(ffn)
 
-            con1.Text = sCon1 & (i + 1).ToString & "/" & iCount.ToString
-            ref1.Text = sRef1 & (i + 1).ToString & "/" & iCount.ToString
-            con2.Text = sCon2 & oWatch.Elapsed.ToString("mm\:ss")
-            ref2.Text = sRef2 & con2.Text.Substring(sCon2.Length)
+            lviConsFound.Text = sConsFound & (i + 1).ToString & "/" & iCount.ToString
+            lviRefsFound.Text = sRefsFound & (i + 1).ToString & "/" & iCount.ToString
+            lviConsTime.Text = sConsTime & oWatch.Elapsed.ToString("mm\:ss")
+            lviRefsTime.Text = sRefsTime & lviConsTime.Text.Substring(sConsTime.Length)
             If AppExit() Then Exit Sub
         Next
 
