@@ -14,30 +14,30 @@ Partial Public Class frmMain
 
         ' Creates a folder inside the focused panel's folder, logs it, refreshes the panels and
         ' then either enters the new folder or selects it.
-        Dim liFirstVisibleItem As Integer
-        Dim sFocusedItem, sNewDirExists As String, sNewDirFFNTmp As String
+        Dim iTopIndexOther As Integer
+        Dim ffnFocusedOther, sNewDirName As String, ffnNewDir As String
 
-        Dim lvFocused As ListView = Nothing, sLVFocusedName As String = ""
-        If Not ListViewFocused(lvFocused, sLVFocusedName, Nothing, "") Then Return False
+        Dim lvFocused As ListView = Nothing, sSelectedText As String = ""
+        If Not ListViewFocused(lvFocused, sSelectedText, Nothing, "") Then Return False
 
-        sNewDirExists = InputEntryName(INPUT_MAKE_DIR, sLVFocusedName)
+        sNewDirName = InputEntryName(INPUT_MAKE_DIR, sSelectedText)
         ' An empty name ends without creating anything.
-        If sNewDirExists.Length = 0 Then Exit Function
+        If sNewDirName.Length = 0 Then Exit Function
 
         Dim sPath As String
         Dim lvOther As ListView
 
         sPath = lvFocused.Items(0).Name
-        sNewDirFFNTmp = My.Computer.FileSystem.CombinePath(sPath, sNewDirExists)
+        ffnNewDir = My.Computer.FileSystem.CombinePath(sPath, sNewDirName)
 
         ' An existing folder of that name is not created again.
-        If DirectoryExists(sNewDirFFNTmp, True) Then
+        If DirectoryExists(ffnNewDir, True) Then
             Exit Function
         End If
 
         Try
-            Directory.CreateDirectory(sNewDirFFNTmp)
-            FileLogAppend("Создание папки  " & sNewDirFFNTmp)
+            Directory.CreateDirectory(ffnNewDir)
+            FileLogAppend("Создание папки  " & ffnNewDir)
 
             ' Item 0 of each panel carries the panel's folder path. When both panels show the same
             ' folder, the other panel is refilled too, keeping its top row and selected item.
@@ -45,12 +45,12 @@ Partial Public Class frmMain
 
                 lvOther = PanelOther(lvFocused)
 
-                liFirstVisibleItem = lvOther.TopItem.Index
-                sFocusedItem = ""
+                iTopIndexOther = lvOther.TopItem.Index
+                ffnFocusedOther = ""
                 If lvOther.SelectedItems.Count > 0 Then
-                    sFocusedItem = lvOther.SelectedItems(0).Name
+                    ffnFocusedOther = lvOther.SelectedItems(0).Name
                 ElseIf lvOther.FocusedItem IsNot Nothing Then
-                    sFocusedItem = lvOther.FocusedItem.Name
+                    ffnFocusedOther = lvOther.FocusedItem.Name
                 End If
 
                 ' When the focused panel will move into the new folder, only the other panel is
@@ -63,12 +63,12 @@ Partial Public Class frmMain
                 With lvOther
                     ' Scrolling to the last item and then back to the saved top index brings that
                     ' item to the top of the view, restoring the scroll position the refill lost.
-                    .Items(lvOther.Items.Count - 1).EnsureVisible()
-                    .Items(liFirstVisibleItem).EnsureVisible()
+                    .Items(.Items.Count - 1).EnsureVisible()
+                    .Items(iTopIndexOther).EnsureVisible()
 
-                    If sFocusedItem.Length > 0 Then
-                        .Items(sFocusedItem).Focused = True
-                        .Items(sFocusedItem).Selected = True
+                    If ffnFocusedOther.Length > 0 Then
+                        .Items(ffnFocusedOther).Focused = True
+                        .Items(ffnFocusedOther).Selected = True
                     End If
                 End With
 
@@ -79,14 +79,14 @@ Partial Public Class frmMain
             End If
 
             If mbGoToNewFold Then
-                GoToDirectory(lvFocused, sNewDirFFNTmp, True)
+                GoToDirectory(lvFocused, ffnNewDir, True)
             Else
                 Dim liTmp As ListViewItem
                 ' The old selection is cleared so that the new folder is the only selected item.
                 For Each liTmp In lvFocused.SelectedItems
                     liTmp.Selected = False
                 Next
-                ListViewSelect(lvFocused, sNewDirFFNTmp)
+                ListViewSelect(lvFocused, ffnNewDir)
             End If
 
         Catch ex As Exception
@@ -148,7 +148,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub chkConsWithFileName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkConsWithFileName.CheckedChanged
-        Dim chk As CheckBox = sender
         If IsLoadingOrHidden() Then Exit Sub
         FillingListViewConsOrRefs2(lvCons)
     End Sub
@@ -583,8 +582,8 @@ Partial Public Class frmMain
         If lv Is Nothing Then Return False
 
         Dim iCount As Integer
-        Dim bIsSW, bIsSWFFN, bIsFile, bIsDir, bUsingFileExists, bSaveName, bFileExists As Boolean
-        Dim bIsSWDot, bNoSWFile, bIsUsed As Boolean
+        Dim bIsCons, bIsSWFFN, bIsFile, bIsDir, bUsingFileExists, bIsPanel, bFileExists As Boolean
+        Dim bIsRefs, bNotUsed, bIsUsed As Boolean
 
         iCount = lv.SelectedItems.Count
 
@@ -595,28 +594,28 @@ Partial Public Class frmMain
 
         ' Rename, copy, move, delete and make-folder require a panel whose name matches
         ' MASK_LV_LR.
-        bSaveName = lv.Name Like MASK_LV_LR
+        bIsPanel = lv.Name Like MASK_LV_LR
 
 
-        bIsSW = lv.Name.Equals(LV_CONS)
-        bIsSWDot = lv.Name.Equals(LV_REFS)
+        bIsCons = lv.Name.Equals(LV_CONS)
+        bIsRefs = lv.Name.Equals(LV_REFS)
 
         ' Visibility is set before the load and replace-check exits so the menu layout follows the
         ' list even when enabling is skipped.
-        mnuFileShow.Visible = bIsSW Or bIsSWDot
-        popupFileShow.Visible = bIsSW Or bIsSWDot
+        mnuFileShow.Visible = bIsCons Or bIsRefs
+        popupFileShow.Visible = bIsCons Or bIsRefs
 
-        mnuFileOpenUsing.Visible = bIsSWDot
-        popupFileOpenUsing.Visible = bIsSWDot
+        mnuFileOpenUsing.Visible = bIsRefs
+        popupFileOpenUsing.Visible = bIsRefs
 
-        mnuFileShowUsing.Visible = bIsSWDot
-        popupFileShowUsing.Visible = bIsSWDot
+        mnuFileShowUsing.Visible = bIsRefs
+        popupFileShowUsing.Visible = bIsRefs
 
-        mnuFileOpenRefer.Visible = bIsSW
-        popupFileOpenRefer.Visible = bIsSW
+        mnuFileOpenRefer.Visible = bIsCons
+        popupFileOpenRefer.Visible = bIsCons
 
-        mnuFileShowRefer.Visible = bIsSW
-        popupFileShowRefer.Visible = bIsSW
+        mnuFileShowRefer.Visible = bIsCons
+        popupFileShowRefer.Visible = bIsCons
 
         If IsLoadingOrHidden() Then Return False
         ' Exit Function returns False, leaving every command disabled during the replace check.
@@ -640,7 +639,7 @@ Partial Public Class frmMain
             ' Column 6 is read twice: once as the using file path and once as the state text
             ' compared with NOT_USED and IS_USED.
             sState = .SubItems(6).Text
-            bNoSWFile = (sState.Equals(NOT_USED) Or sState.Length = 0)
+            bNotUsed = (sState.Equals(NOT_USED) Or sState.Length = 0)
 
 
             bIsUsed = sState.Equals(IS_USED)
@@ -659,16 +658,16 @@ Partial Public Class frmMain
             ' False for files and unreadable paths, so only a readable folder with no entries
             ' qualifies.
             bIsEmptyDir = (DirectoryIsEmpty(sFFN)) And .Index > 0
-            bRenameEnabled = bSaveName And (bIsFile Or sState.Equals(IS_USED)) _
+            bRenameEnabled = bIsPanel And (bIsFile Or sState.Equals(IS_USED)) _
                          And mbFindWasExec And Not gbReadOnly And iCount = 1
 
-            Dim bOpenEnabled, bDeleteEnabled, bMoveEnabled As Boolean
+            Dim bCopyEnabled, bDeleteEnabled, bMoveEnabled As Boolean
 
-            bOpenEnabled = bSaveName And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
-            bMoveEnabled = bSaveName And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
-            bMakeDirEn = bSaveName
+            bCopyEnabled = bIsPanel And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
+            bMoveEnabled = bIsPanel And bIsFile And mbFindWasExec And Not gbReadOnly And iCount = 1
+            bMakeDirEn = bIsPanel
             ' An empty folder is deletable without the file, find and single-selection conditions.
-            bDeleteEnabled = bSaveName And Not gbReadOnly And (bIsSWFFN And bNoSWFile And mbFindWasExec And iCount = 1 Or bIsEmptyDir)
+            bDeleteEnabled = bIsPanel And Not gbReadOnly And (bIsSWFFN And bNotUsed And mbFindWasExec And iCount = 1 Or bIsEmptyDir)
 
             ' For a folder the Tags get an empty string instead of the folder path.
             If Not bFileExists And bIsDir Then _
@@ -722,9 +721,9 @@ Partial Public Class frmMain
             popupFileRename.Enabled = bRenameEnabled
             lblFileRename.Enabled = bRenameEnabled
 
-            mnuFileCopy.Enabled = bOpenEnabled
-            popupFileCopy.Enabled = bOpenEnabled
-            lblFileCopy.Enabled = bOpenEnabled
+            mnuFileCopy.Enabled = bCopyEnabled
+            popupFileCopy.Enabled = bCopyEnabled
+            lblFileCopy.Enabled = bCopyEnabled
 
             mnuFileMove.Enabled = bMoveEnabled
             popupFileMove.Enabled = bMoveEnabled
@@ -761,8 +760,8 @@ Partial Public Class frmMain
                 popupFileNameToPnum.Enabled = bFileExists And bEnChngPNum And mbFindWasExec And Not gbReadOnly
 
 
-                mnuFilePnumToName.Enabled = bFileExists And bSaveName And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
-                popupFilePnumToName.Enabled = bFileExists And bSaveName And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
+                mnuFilePnumToName.Enabled = bFileExists And bIsPanel And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
+                popupFilePnumToName.Enabled = bFileExists And bIsPanel And bEnChngPNum And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
 
 
                 mnuFileEditPnum.Enabled = bFileExists And mbFindWasExec And Not gbReadOnly
@@ -773,18 +772,18 @@ Partial Public Class frmMain
                 popupFileDeletePnum.Enabled = bFileExists And sPNum.Length > 0 And mbFindWasExec And Not gbReadOnly
 
 
-                mnuFileRefReplace.Visible = bIsSWDot And mbFindWasExec And Not gbReadOnly
-                popupFileRefReplace.Visible = bIsSWDot And mbFindWasExec And Not gbReadOnly
-                mnuFileRefReplace.Enabled = bIsSWDot And mbFindWasExec And Not gbReadOnly
-                popupFileRefReplace.Enabled = bIsSWDot And mbFindWasExec And Not gbReadOnly
+                mnuFileRefReplace.Visible = bIsRefs And mbFindWasExec And Not gbReadOnly
+                popupFileRefReplace.Visible = bIsRefs And mbFindWasExec And Not gbReadOnly
+                mnuFileRefReplace.Enabled = bIsRefs And mbFindWasExec And Not gbReadOnly
+                popupFileRefReplace.Enabled = bIsRefs And mbFindWasExec And Not gbReadOnly
 
 
             End If
 
         End With
 
-        mnuFileSepaRef.Visible = bIsSWDot
-        popupFileSepaRef.Visible = bIsSWDot
+        mnuFileSepaRef.Visible = bIsRefs
+        popupFileSepaRef.Visible = bIsRefs
 
         ' The result tells callers whether the selected row is an existing file; the double-click
         ' handler opens only then.
@@ -833,12 +832,12 @@ Partial Public Class frmMain
 
         If mbMoveRename Then Exit Sub
 
-        ' The flag is set only after the move/rename exit and is cleared at Zzz on every later
+        ' The flag is set only after the move/rename exit and is cleared at PathEndPoint on every later
         ' path, including after an exception.
         mbListViewItemSelect = True
 
         Try
-            If lv Is Nothing OrElse lv.SelectedItems.Count = 0 Then GoTo Zzz
+            If lv Is Nothing OrElse lv.SelectedItems.Count = 0 Then GoTo PathEndPoint
 
             With lv.SelectedItems(0)
                 .Focused = True
@@ -851,7 +850,7 @@ Partial Public Class frmMain
 
                     ShowRelativePath(sFFN, .ImageKey)
 
-                    If IsLoadingOrHidden() Then GoTo Zzz
+                    If IsLoadingOrHidden() Then GoTo PathEndPoint
 
                     FillingListViewUsingAndRefs()
                 End If
@@ -861,7 +860,7 @@ Partial Public Class frmMain
             MessExce("ListViewItemSelect", ex)
         End Try
 
-Zzz:
+PathEndPoint:
         mbListViewItemSelect = False
 
     End Sub
