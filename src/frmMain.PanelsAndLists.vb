@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
     Private Sub chkConsWithFileName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkConsWithFileName.CheckedChanged
         If IsLoadingOrHidden() Then Exit Sub
-        FillingListViewConsOrRefs2(lvCons)
+        RefillListViewConsOrRefs(lvCons)
     End Sub
 
     Private Sub chkAll_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllCons.CheckedChanged, chkAllRefs.CheckedChanged
@@ -161,9 +161,9 @@ Partial Public Class frmMain
 
         Select Case True
             Case chk Is chkAllCons
-                FillingListViewConsOrRefs2(lvCons)
+                RefillListViewConsOrRefs(lvCons)
             Case chk Is chkAllRefs
-                FillingListViewConsOrRefs2(lvRefs)
+                RefillListViewConsOrRefs(lvRefs)
         End Select
     End Sub
 
@@ -179,14 +179,14 @@ Partial Public Class frmMain
         End If
         ' During loading only the image is updated; the list is not refilled.
         If mbLoad Then Exit Sub
-        FillingListViewConsOrRefs2(lvCons)
+        RefillListViewConsOrRefs(lvCons)
     End Sub
 
     Private Sub chkRefs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExistsRefs.CheckedChanged, chkMissingRefs.CheckedChanged, chkFilesSw.CheckedChanged, chkFilesNoSW.CheckedChanged
         Dim chk As CheckBox = sender
         chk.Font = IIf(chk.Checked, New Font(chk.Font, FontStyle.Regular), New Font(chk.Font, FontStyle.Bold))
         If IsLoadingOrHidden() Then Exit Sub
-        FillingListViewConsOrRefs2(lvRefs)
+        RefillListViewConsOrRefs(lvRefs)
     End Sub
 
 #End Region

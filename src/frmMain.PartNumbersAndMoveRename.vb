@@ -8,10 +8,10 @@ Partial Public Class frmMain
         Dim ex1 As Exception, ex2 As Exception, ex3 As Exception
         ' The pattern matches SolidWorks extensions such as .sldprt, .sldasm and .slddrw in any
         ' case. Any other file hides the preview.
-        Dim bLS As Boolean = sPath Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+        Dim bIsSwFile As Boolean = sPath Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
 
         With frmImage
-            If bLS And mbShowImage Then
+            If bIsSwFile And mbShowImage Then
                 Try
                     If Not .Visible Then
                         .Show(Me)
@@ -31,7 +31,6 @@ Partial Public Class frmMain
                         .lblFileName.ForeColor = Color.FromKnownColor(System.Drawing.KnownColor.Blue)
                     Catch ex1
                     End Try
-                    Dim oImg As Image = .picImage.Image
                     .lblFileName.Text = Path.GetFileName(sPath)
                     .ToolTip1.SetToolTip(.lblFileName, sPath)
                     .TopLevel = True
@@ -52,8 +51,8 @@ Partial Public Class frmMain
     Private Sub FillingListViewUsingAndRefs()
         ' The wait cursor is set and restored only when the cursor was the default, so a caller
         ' that already shows a wait cursor keeps it.
-        Dim bCursor As Boolean = Cursor = Cursors.Default
-        If bCursor Then Cursor = Cursors.WaitCursor
+        Dim bDefaultCursor As Boolean = Cursor = Cursors.Default
+        If bDefaultCursor Then Cursor = Cursors.WaitCursor
 
         lvCons.BeginUpdate() : lvRefs.BeginUpdate()
 
@@ -64,13 +63,13 @@ Partial Public Class frmMain
 
         lvCons.EndUpdate() : lvRefs.EndUpdate()
 
-        If bCursor Then Cursor = Cursors.Default
+        If bDefaultCursor Then Cursor = Cursors.Default
     End Sub
 
 
-    Private Sub FillingListViewConsOrRefs2(ByVal lv As ListView)
-        Dim bCursor As Boolean = Cursor = Cursors.Default
-        If bCursor Then Cursor = Cursors.WaitCursor
+    Private Sub RefillListViewConsOrRefs(ByVal lv As ListView)
+        Dim bDefaultCursor As Boolean = Cursor = Cursors.Default
+        If bDefaultCursor Then Cursor = Cursors.WaitCursor
 
         lv.BeginUpdate()
 
@@ -80,7 +79,7 @@ Partial Public Class frmMain
 
         lv.EndUpdate()
 
-        If bCursor Then Cursor = Cursors.Default
+        If bDefaultCursor Then Cursor = Cursors.Default
     End Sub
 
 
@@ -94,7 +93,7 @@ Partial Public Class frmMain
             Dim oLVIt As ListViewItem
             Dim nReplaceable As Integer = 0, nNoReplaceable As Integer = 0
             Dim nFiles As Integer
-            Dim ffnCont As String, sPnumTXTOld As String, oLVItTXT As ListViewItem
+            Dim ffnCont As String, oLVItTXT As ListViewItem
 
             lvCons.Columns(0).ImageKey = ICON_USING
             lvCons.Refresh()
@@ -122,8 +121,6 @@ Partial Public Class frmMain
                         ffnCont = oLVItTXT.Name
                         If ffnCont.Length > 0 AndAlso Not oLVItTXT.ImageKey Is Nothing _
                                 AndAlso Not oLVItTXT.ImageKey Like MASK_REP AndAlso Not oLVItTXT.ImageKey Like MASK_NOREP Then
-
-                            sPnumTXTOld = oLVItTXT.ImageKey.Substring(0, 6)
 
                             With oLVItTXT
                                 .ForeColor = Color.Green
@@ -195,7 +192,7 @@ Partial Public Class frmMain
 
     Private Sub SetPartsNumbers(ByVal oListView As ListView, Optional ByVal sEditPnum As String = Nothing)
         Dim sFFN As String, sNewPnum As String
-        Dim oLVI As ListViewItem, sBuf As String, nIndex As Integer
+        Dim oLVI As ListViewItem, sDateSizePathOld As String, nIndex As Integer
         Cursor = Cursors.WaitCursor
 
         For Each oLVI In oListView.Items
@@ -211,12 +208,12 @@ Partial Public Class frmMain
                 Try
                     ' The date/size/path line is read before writing, because gArrFilesListNew is
                     ' looked up by its old value and the write changes date and size.
-                    sBuf = DateSizePath(sFFN) : Me.Refresh()
+                    sDateSizePathOld = DateSizePath(sFFN) : Me.Refresh()
                     If SetPartNumber(sFFN, sNewPnum) Then
                         If AppExit() Then Exit Sub
                         SetPartNumberInListViews(sFFN, sNewPnum)
                         UpdateArraySWPnum(sFFN, sNewPnum)
-                        nIndex = Array.IndexOf(gArrFilesListNew, sBuf)
+                        nIndex = Array.IndexOf(gArrFilesListNew, sDateSizePathOld)
                         ' The entry and the line after it are both replaced; the second line holds
                         ' "  PN " and the number.
                         If nIndex > -1 Then gArrFilesListNew(nIndex) = DateSizePath(sFFN) : nIndex += 1 : gArrFilesListNew(nIndex) = "  PN " & sNewPnum
@@ -273,8 +270,7 @@ Partial Public Class frmMain
 
 
     Private Sub UpdateArraySwCons(ByVal ffnContOld As String, ByVal ffnContNew As String, Optional ByVal ffnContCopy As String = "")
-        Dim nCont As Integer = -1
-        nCont = Array.BinarySearch(mArrSwCons, ffnContOld, System.Collections.CaseInsensitiveComparer.Default)
+        Dim nCont As Integer = Array.BinarySearch(mArrSwCons, ffnContOld, System.Collections.CaseInsensitiveComparer.Default)
         If nCont < 0 Then Exit Sub    'такого элемента в массиве нет
 
         ' A copy keeps the old entry and adds the new name, then sorts again so later searches
@@ -342,18 +338,18 @@ Partial Public Class frmMain
         Dim sFFN As String = lv.SelectedItems(0).Name
         ' The reverse of PartNumberByFullFileName: " becomes '', / becomes ULINE2, and other
         ' characters not allowed in file names become "_". The result has no extension.
-        Dim sfn As String = sPN.Replace("""", "''").Replace("*", "_").Replace("/", ULINE2).Replace("\", "_") _
+        Dim sNewName As String = sPN.Replace("""", "''").Replace("*", "_").Replace("/", ULINE2).Replace("\", "_") _
             .Replace(":", "_").Replace("?", "_").Replace("<", "_") _
             .Replace(">", "_").Replace("|", "_")
         Dim sExt As String = Path.GetExtension(sFFN)
         Dim sNameOnly As String = Path.GetFileNameWithoutExtension(sFFN)
-        Dim sEx As String = ""
+        Dim sBracketSuffix As String = ""
 
         ' A trailing [..] part of the current name is carried over. For example, PN "A/1" on "X
         ' [b].sldprt" gives "A" & ULINE2 & "1 [b]".
-        If sNameOnly Like "*[[]*[]]" Then sEx = sNameOnly.Substring(sNameOnly.LastIndexOf("["))
+        If sNameOnly Like "*[[]*[]]" Then sBracketSuffix = sNameOnly.Substring(sNameOnly.LastIndexOf("["))
 
-        Return (sfn & " " & sEx).TrimEnd
+        Return (sNewName & " " & sBracketSuffix).TrimEnd
     End Function
 
 
@@ -452,7 +448,7 @@ Partial Public Class frmMain
 
             mbGoToFold = False
         Else
-            MessExcl("Не найдена папка: " & vbCrLf & fdn, MessageBoxButtons.OK)
+            MessExcl(FOLDER_NOT_FOUND & vbCrLf & fdn, MessageBoxButtons.OK)
         End If
         ' The folders of both panels and the active panel are saved even when the folder was not
         ' found. Item 0 of each panel holds that panel's folder.
@@ -467,77 +463,73 @@ Partial Public Class frmMain
     ''' moved into the folder shown by item 0 of lvOther under the new name.
     ''' </summary>
     Private Function MoveRenameEntries(ByVal lv As ListView, ByVal sNewName As String, Optional ByVal lvOther As ListView = Nothing) As Boolean
-        Dim nProc As Integer = Nothing, sProc As String = ""
-        If Not IsSWOpen(nProc, sProc, Nothing) Then Exit Function
+        Dim iDocumentsCount As Integer = Nothing, sSwVersion As String = ""
+        If Not IsSWOpen(iDocumentsCount, sSwVersion, Nothing) Then Exit Function
 
-        Dim bRES1isCopy As Boolean, sPath As String = "", sPathOther As String = "", sRes1isCopy As String = "", sRes2FFN As String = ""
-        Dim sFirstItemName As String = lv.Items(0).Name, sDestPath As String = "", bFL As Boolean, bDL As Boolean, bO As Boolean
-        bFL = False : bDL = False
+        Dim bMoveToOther As Boolean, sOldName As String = "", ffnSource As String = "", sExt As String = "", ffnTarget As String = ""
+        Dim sFirstItemName As String = lv.Items(0).Name, sDestPath As String = "", bIsFile As Boolean, bIsDir As Boolean, bRenameInPlace As Boolean
 
-        bO = lvOther Is Nothing
-        bRES1isCopy = Not bO
+        bRenameInPlace = lvOther Is Nothing
+        bMoveToOther = Not bRenameInPlace
 
-        Dim bAllSuccess As Boolean = False
-        Dim nRes As Boolean = True
+        Dim bMoved As Boolean = True
 
         If lv.SelectedItems.Count = 0 Then Exit Function
-        Dim oLI As ListViewItem = lv.SelectedItems(0), nLI As Integer, nTI As Integer, sTI As String
+        Dim oLI As ListViewItem = lv.SelectedItems(0), iItemIndex As Integer, iTopIndex As Integer, ffnTopItem As String
 
         If oLI Is Nothing Then Exit Function
         ' Item 0 of a panel stands for the panel's own folder, so it is never renamed or moved.
-        nLI = oLI.Index : If nLI = 0 Then Exit Function
+        iItemIndex = oLI.Index : If iItemIndex = 0 Then Exit Function
 
         Select Case True
-            Case bRES1isCopy : sDestPath = lvOther.Items(0).Name
-            Case bO : sDestPath = sFirstItemName
+            Case bMoveToOther : sDestPath = lvOther.Items(0).Name
+            Case bRenameInPlace : sDestPath = sFirstItemName
         End Select
 
-        nTI = lv.TopItem.Index : sTI = lv.TopItem.Name
+        iTopIndex = lv.TopItem.Index : ffnTopItem = lv.TopItem.Name
 
         With oLI
             ' SubItems(1).Tag holds the extension without its dot, which is added back below
             ' before building the target name.
-            sPath = .Text.Trim : sPathOther = .Name : sRes1isCopy = CStr(.SubItems(1).Tag)
+            sOldName = .Text.Trim : ffnSource = .Name : sExt = CStr(.SubItems(1).Tag)
         End With
 
         Select Case True
-            Case bO : If String.Compare(sNewName, sPath, True) = 0 Then Exit Function 'Новое имя совпадает со старым
-            Case bRES1isCopy
+            Case bRenameInPlace : If String.Compare(sNewName, sOldName, True) = 0 Then Exit Function 'Новое имя совпадает со старым
+            Case bMoveToOther
         End Select
 
-        If sRes1isCopy.Length > 0 Then sRes1isCopy = "." & sRes1isCopy  'Добавляем точку для расширения
+        If sExt.Length > 0 Then sExt = "." & sExt  'Добавляем точку для расширения
 
-        bFL = FileExists(sPathOther, False) : bDL = DirectoryExists(sPathOther, False)
+        bIsFile = FileExists(ffnSource, False) : bIsDir = DirectoryExists(ffnSource, False)
 
-        If Not (bFL Or bDL) Then Exit Function
+        If Not (bIsFile Or bIsDir) Then Exit Function
 
-        sRes2FFN = PathCombine(sDestPath, sNewName & sRes1isCopy)
+        ffnTarget = PathCombine(sDestPath, sNewName & sExt)
 
-        If bFL Then
-            If FileExists(sRes2FFN, False) Then
-                MessExcl("Файл с именем" & vbCrLf & sRes2FFN & vbCrLf & "уже существует", MessageBoxButtons.OK) : Return nRes
+        If bIsFile Then
+            If FileExists(ffnTarget, False) Then
+                MessExcl(FILE_WITH_NAME & vbCrLf & ffnTarget & vbCrLf & ALREADY_EXIST, MessageBoxButtons.OK) : Return bMoved
             End If
         End If
 
         ' A target equal to the source, ignoring case, is left alone.
-        If sPathOther.Equals(sRes2FFN, StringComparison.CurrentCultureIgnoreCase) Then Exit Function
+        If ffnSource.Equals(ffnTarget, StringComparison.CurrentCultureIgnoreCase) Then Exit Function
 
         If AppExit() Then Exit Function
 
-        MainStatus(CStr(IIf(bO, RENAMING_3P, MOVING_3P)))
+        MainStatus(CStr(IIf(bRenameInPlace, RENAMING_3P, MOVING_3P)))
 
         mbMoveRename = True
 
-        nRes = MoveRenameEntry(sPathOther, sRes2FFN, bFL, bDL)
+        bMoved = MoveRenameEntry(ffnSource, ffnTarget, bIsFile, bIsDir)
 
-        If Not bAllSuccess Then bAllSuccess = nRes
-
-        If bAllSuccess Then
+        If bMoved Then
             If Not lvOther Is Nothing Then
                 FillingPanels(sDestPath, lvOther, "", Nothing)
-                lvOther.Items(sRes2FFN).EnsureVisible()
+                lvOther.Items(ffnTarget).EnsureVisible()
 
-                lv.BeginUpdate() : lv.Items(sPathOther).Remove() : FoldsFilesCount(lv) : lv.EndUpdate()
+                lv.BeginUpdate() : lv.Items(ffnSource).Remove() : FoldsFilesCount(lv) : lv.EndUpdate()
             Else
                 ' When both panels show the same folder, both are refilled so neither keeps the
                 ' old name.
@@ -550,8 +542,8 @@ Partial Public Class frmMain
 
             oLI = Nothing
             Select Case True
-                Case bRES1isCopy : oLI = lvOther.Items(sRes2FFN)
-                Case bO : oLI = lv.Items(sRes2FFN) : If oLI Is Nothing Then oLI = lv.Items(sPathOther)
+                Case bMoveToOther : oLI = lvOther.Items(ffnTarget)
+                Case bRenameInPlace : oLI = lv.Items(ffnTarget) : If oLI Is Nothing Then oLI = lv.Items(ffnSource)
             End Select
 
             FileWriteProjectsPathTXT()
@@ -564,10 +556,10 @@ Partial Public Class frmMain
 
             ' Scrolling to the last item and then back to the old top item puts that item at the
             ' top again.
-            If bO AndAlso nTI < nLI Then
+            If bRenameInPlace AndAlso iTopIndex < iItemIndex Then
                 lv.Items(lv.Items.Count - 1).EnsureVisible()
                 Try
-                    lv.Items(sTI).EnsureVisible()
+                    lv.Items(ffnTopItem).EnsureVisible()
                 Catch ex As Exception
                     'Just ignore
                 End Try
@@ -578,7 +570,7 @@ Partial Public Class frmMain
 
         MainStatus("") : mbMoveRename = False
 
-        Return nRes
+        Return bMoved
     End Function
 
 
@@ -587,11 +579,11 @@ Partial Public Class frmMain
     ''' deleted. If any step fails, the references point at the source again, the copy is deleted
     ''' and the source remains. A folder is moved only when it holds no file.
     ''' </summary>
-    Private Function MoveRenameEntry(ByVal sfn As String, ByVal dfn As String, ByVal bOneFile As Boolean, ByVal bOneFold As Boolean) As Boolean
+    Private Function MoveRenameEntry(ByVal sfn As String, ByVal dfn As String, ByVal bIsFile As Boolean, ByVal bIsDir As Boolean) As Boolean
         MoveRenameEntry = False
         Try
-            If bOneFile Then
-                Dim sDatePath As String = DateSizePath(sfn)
+            If bIsFile Then
+                Dim sDateSizePath As String = DateSizePath(sfn)
 
                 MainStatus(COPYING_FILE_3P)
 
@@ -610,14 +602,14 @@ Partial Public Class frmMain
                 End If
                 UpdateArraySwFiles(sfn, dfn)
                 UpdateArraysConsRefs(sfn, dfn, "", "", False)
-                UpdateArrayFilesListNew(sDatePath, dfn, "", "", "")
+                UpdateArrayFilesListNew(sDateSizePath, dfn, "", "", "")
                 FileLogAppend("Перемещение  " & sfn & "  ==>  " & dfn)
-            ElseIf bOneFold Then
-                Dim slf() As String
-                slf = Directory.GetFiles(sfn, "*.*", SearchOption.AllDirectories)
+            ElseIf bIsDir Then
+                Dim arrFiles() As String
+                arrFiles = Directory.GetFiles(sfn, "*.*", SearchOption.AllDirectories)
 
                 ' A folder is moved only when neither it nor any subfolder holds a file.
-                If slf.GetUpperBound(0) >= 0 Then Exit Function
+                If arrFiles.GetUpperBound(0) >= 0 Then Exit Function
                 Directory.Move(sfn, dfn)
             End If
         Catch ex As Exception
