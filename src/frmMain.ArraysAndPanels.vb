@@ -55,14 +55,14 @@ Partial Public Class frmMain
                 ' loop are not scanned.
                 For i As Integer = 0 To gConRef.GetUpperBound(1)
                     If gConRef(0, i).Equals(ffnCont, StringComparison.CurrentCultureIgnoreCase) Then
-                        Dim cc As Integer = gConRef.GetUpperBound(1) + 1
+                        Dim iNewCol As Integer = gConRef.GetUpperBound(1) + 1
                         ' ReDim Preserve can only resize the last dimension, which is why pairs
                         ' are stored as columns.
-                        ReDim Preserve gConRef(3, cc)
-                        gConRef(0, cc) = ffnContNew
-                        gConRef(1, cc) = gConRef(1, i)
-                        gConRef(2, cc) = gConRef(2, i)
-                        gConRef(3, cc) = gConRef(3, i)
+                        ReDim Preserve gConRef(3, iNewCol)
+                        gConRef(0, iNewCol) = ffnContNew
+                        gConRef(1, iNewCol) = gConRef(1, i)
+                        gConRef(2, iNewCol) = gConRef(2, i)
+                        gConRef(3, iNewCol) = gConRef(3, i)
                         ConToArray(mArrSwCons, ffnContNew)
                     End If
                 Next i
@@ -80,17 +80,17 @@ Partial Public Class frmMain
                     ' Columns are blanked, not removed, so gConRef keeps its size and later scans
                     ' meet empty entries.
                     gConRef(0, i) = ""
-                    Dim ss As String = gConRef(1, i)
+                    Dim ffnRef As String = gConRef(1, i)
                     ' Blanked before the search below, so this column does not count as a
                     ' remaining user of the reference.
                     gConRef(1, i) = ""
 
                     Dim ii As Integer = 0
                     For ii = 0 To gConRef.GetUpperBound(1)
-                        If String.Equals(gConRef(1, ii), ss, StringComparison.CurrentCultureIgnoreCase) Then Exit For
+                        If String.Equals(gConRef(1, ii), ffnRef, StringComparison.CurrentCultureIgnoreCase) Then Exit For
                     Next ii
                     ' The reference leaves mArrSwRefs only when no other column still names it.
-                    If ii > gConRef.GetUpperBound(1) Then UpdateArraySwRefs(ss, "")
+                    If ii > gConRef.GetUpperBound(1) Then UpdateArraySwRefs(ffnRef, "")
 
                     gConRef(2, i) = ""
                     gConRef(3, i) = ""
@@ -128,7 +128,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function ReferencesReplace(ByVal ffnRefOld As String, ByVal ffnRefNew As String) As Integer
         Dim bReplaceable As Boolean     ' все ссылки могут быть заменены
-        Dim errSum As Integer = 0       ' возращаемое количество неудачных правок в контейнерах
+        Dim iReplacedRows As Integer = 0       ' возращаемое количество строк контейнеров с заменённой ссылкой
         If lvCons.Columns(0).ImageKey.Equals(ICON_REFS_NOREPLACEABLE) Then Return 0
         Dim sRefOld As String = RelativePath(ffnRefOld)
         Dim sRefNew As String = RelativePath(ffnRefNew)
@@ -169,21 +169,20 @@ Partial Public Class frmMain
             End With
 
             ' ------ проверка и замена правильной ссылки ------
-            Dim k As String = lvi.Name    ' ключ для поиска контейнера в lvCons
+            Dim ffnCont As String = lvi.Name    ' ключ для поиска контейнера в lvCons
 
-            If k.Length = 0 Then
-                errSum = -1    ' контейнер не найден
-                Return errSum
+            If ffnCont.Length = 0 Then
+                Return -1    ' контейнер не найден
             End If
             ' EqualItemsUpdate rewrites RelPath on every row with the same key and returns how
             ' many there were. Later duplicates of an edited container are therefore skipped here,
-            ' but they are already in errSum.
-            If lvi.SubItems(6).Text.Equals(sRefNew) Then Continue For
+            ' but they are already in iReplacedRows.
+            If lvi.SubItems(SUB_PATH_OTHER).Text.Equals(sRefNew) Then Continue For
 
-            Dim sPrefix1 As String = lvi.ImageKey
+            Dim sImageKey As String = lvi.ImageKey
             ' ImageKey must be at least 6 characters long. Its first 6 are the base that SUFF_REP
             ' or SUFF_NOREP is appended to.
-            Dim sPrefix6 As String = sPrefix1.Substring(0, 6)
+            Dim sImageKeyBase As String = sImageKey.Substring(0, 6)
 
             With lvi
                 .Focused = True
@@ -192,40 +191,40 @@ Partial Public Class frmMain
 
             ' A non-replaceable row ends the pass before it is backed up. The count then falls
             ' short of cConsRefsCount, and the whole change is rolled back.
-            If sPrefix1 Like MASK_NOREP Then Exit For
+            If sImageKey Like MASK_NOREP Then Exit For
 
-            If sPrefix1 Like MASK_REP Then 'если ссылки заменяемые
+            If sImageKey Like MASK_REP Then 'если ссылки заменяемые
             ElseIf mbCheckBeforeReplace Then   'проверка перед заменой всех ссылок
                 MainStatus(CHECKING_REF_REPLACE_3P)
-                EqualItemsUpdate(lvCons, k, ICON_SCAN, Color.Green, sRefOld)     ' показать как проверяемый - Green
+                EqualItemsUpdate(lvCons, ffnCont, ICON_SCAN, Color.Green, sRefOld)     ' показать как проверяемый - Green
             End If
 
 
             'Backup copy
 
             ' --------- делаем резервную копию контейнера --------------
-            EqualItemsUpdate(lvCons, k, ICON_REPLACE, Color.DarkMagenta, sRefOld) ' показать как заменяемый - DarkMagenta
+            EqualItemsUpdate(lvCons, ffnCont, ICON_REPLACE, Color.DarkMagenta, sRefOld) ' показать как заменяемый - DarkMagenta
             ' Backup names carry the row index: row 3 "D:\Pj\asm.sldasm" becomes "asm_3.sldasm".
             ' This keeps equal file names from different folders apart in the one backup folder.
             ' The restore loop rebuilds the name from lvi.Index, so rows must keep their order
             ' between backup and restore.
-            Dim f As String = FileNameWithIndex(k, lvi.Index)
-            Dim ffnBackup As String = PathCombine(sBackup, f)
+            Dim sBackupName As String = FileNameWithIndex(ffnCont, lvi.Index)
+            Dim ffnBackup As String = PathCombine(sBackup, sBackupName)
             ' Date, size and path are captured before the edit. Both the update and the restore
             ' loop pass this Tag on.
-            lvi.Tag = DateSizePath(k)
+            lvi.Tag = DateSizePath(ffnCont)
             MainStatus(BACKUPING_CONTAINER_3P)
             ' A failed copy stops the pass before this container is edited. The shortfall rolls
             ' back the earlier ones.
-            If Not FileCopy(k, ffnBackup, True) Then
-                EqualItemsUpdate(lvCons, k, sPrefix1, Color.FromKnownColor(KnownColor.WindowText), sRefOld)    ' отменить статус заменяемый
+            If Not FileCopy(ffnCont, ffnBackup, True) Then
+                EqualItemsUpdate(lvCons, ffnCont, sImageKey, Color.FromKnownColor(KnownColor.WindowText), sRefOld)    ' отменить статус заменяемый
                 Exit For    ' файл не скопирован
             End If
 
             'Replace...
 
             ' ------ правим ссылки в контейнере ------
-            Dim iStatus As Integer = ReferencesReplaced(k, ffnRefOld, ffnRefNew, False)
+            Dim iStatus As Integer = ReferencesReplaced(ffnCont, ffnRefOld, ffnRefNew, False)
             ' On an exit request, both the array update and the restore are skipped. The backup
             ' folder is still deleted, and containers already edited keep the new reference.
             If AppExit() Then
@@ -233,27 +232,27 @@ Partial Public Class frmMain
             ElseIf iStatus > 0 Then   ' добавляем счётчик ошибок при замене
                 ' Adds the number of rows sharing this key, not a number of failures. The total is
                 ' compared with the WindowText row count taken before the loop.
-                errSum += EqualItemsUpdate(lvCons, k, sPrefix6 & SUFF_REP, Color.FromKnownColor(KnownColor.WindowText), sRefNew)
+                iReplacedRows += EqualItemsUpdate(lvCons, ffnCont, sImageKeyBase & SUFF_REP, Color.FromKnownColor(KnownColor.WindowText), sRefNew)
 
             Else
                 If iStatus = 0 Then ' нет ссылок на заменяемый элемент
-                    EqualItemsUpdate(lvCons, k, sPrefix6 & SUFF_NOREP, Color.FromKnownColor(KnownColor.WindowText), sRefOld)
+                    EqualItemsUpdate(lvCons, ffnCont, sImageKeyBase & SUFF_NOREP, Color.FromKnownColor(KnownColor.WindowText), sRefOld)
                 Else
-                    EqualItemsUpdate(lvCons, k, sPrefix1, Color.FromKnownColor(KnownColor.WindowText), sRefOld)
+                    EqualItemsUpdate(lvCons, ffnCont, sImageKey, Color.FromKnownColor(KnownColor.WindowText), sRefOld)
                 End If
-                ' A zero or negative status stops the pass. Resetting errSum makes the comparison
+                ' A zero or negative status stops the pass. Resetting iReplacedRows makes the comparison
                 ' below fail, so every container already edited is restored. If cConsRefsCount is
                 ' 0, then 0 equals 0 and nothing is restored.
-                errSum = 0
+                iReplacedRows = 0
                 Exit For
             End If
         Next
 
         ' Обновляем массивы ссылок и имён контейнеров
-        bReplaceable = errSum = cConsRefsCount
+        bReplaceable = iReplacedRows = cConsRefsCount
         If bReplaceable Then    ' все ссылки могут быть заменены
             For Each lvi As ListViewItem In lvCons.Items
-                If lvi.SubItems(6).Text.Equals(sRefNew) Then
+                If lvi.SubItems(SUB_PATH_OTHER).Text.Equals(sRefNew) Then
                     Dim s As String = lvi.Name
                     UpdateArraysConsRefs(s, , ffnRefOld, ffnRefNew)
                     UpdateArrayFilesListNew(CStr(lvi.Tag), s, ffnRefOld, ffnRefNew, "")
@@ -268,17 +267,17 @@ Partial Public Class frmMain
             For Each lvi As ListViewItem In lvCons.Items
                 ' Only rows whose RelPath was switched to sRefNew were edited and backed up, so
                 ' only those are moved back.
-                If lvi.SubItems(6).Text.Equals(sRefNew) Then
-                    Dim sCopy As String = lvi.Name
-                    Dim f As String = FileNameWithIndex(sCopy, lvi.Index)
-                    Dim sBack As String = PathCombine(sBackup, f)   ' f - имя файла
-                    FileMove(sBack, sCopy, False)
-                    UpdateArrayFilesListNew(CStr(lvi.Tag), sCopy, "", "", "")
-                    EqualItemsUpdate(lvCons, sCopy, "", lvi.ForeColor, sRefOld)       ' присвоить статус не заменяемый
+                If lvi.SubItems(SUB_PATH_OTHER).Text.Equals(sRefNew) Then
+                    Dim ffnCont As String = lvi.Name
+                    Dim sBackupName As String = FileNameWithIndex(ffnCont, lvi.Index)
+                    Dim sBack As String = PathCombine(sBackup, sBackupName)   ' sBackupName - имя файла
+                    FileMove(sBack, ffnCont, False)
+                    UpdateArrayFilesListNew(CStr(lvi.Tag), ffnCont, "", "", "")
+                    EqualItemsUpdate(lvCons, ffnCont, "", lvi.ForeColor, sRefOld)       ' присвоить статус не заменяемый
                 End If
             Next
             ' Callers see 0 after a rollback.
-            errSum = 0
+            iReplacedRows = 0
 
         End If
         mbReplacesReference = False
@@ -302,7 +301,7 @@ DeleteBackups:
         End With
         mbReplacesReference = False
 
-        Return errSum
+        Return iReplacedRows
     End Function
 
     Private Function FileNameWithIndex(ByVal ffn As String, ByVal iIndex As Integer) As String
@@ -310,7 +309,7 @@ DeleteBackups:
                             & "_" & iIndex.ToString & Path.GetExtension(ffn)
     End Function
 
-    ' обновление в обоих lv.Items.SubItems(6) (RelPath)
+    ' обновление в обоих lv.Items.SubItems(SUB_PATH_OTHER) (RelPath)
     Private Sub RelativePathsUpdate(ByVal ffnOld As String, ByVal ffnNew As String)
         Dim sRefOld As String = RelativePath(ffnOld)
         Dim sRefNew As String = RelativePath(ffnNew)
@@ -318,14 +317,14 @@ DeleteBackups:
         RelativePathUpdate(lvRefs, sRefOld, sRefNew)
     End Sub
 
-    'обновление lv.Items.SubItems(6) (RelPath) в равных ffn
+    'обновление lv.Items.SubItems(SUB_PATH_OTHER) (RelPath) в равных ffn
     Private Sub RelativePathUpdate(ByVal lv As ListView, ByVal sRelPathOld As String, ByVal sRelPathNew As String)
         ' A row without a seventh subitem ends the pass through the catch, and rows after it keep
         ' the old path.
         Try
             For Each lvi As ListViewItem In lv.Items
-                If lvi.SubItems(6).Text.Equals(sRelPathOld, StringComparison.CurrentCultureIgnoreCase) Then
-                    lvi.SubItems(6).Text = sRelPathNew
+                If lvi.SubItems(SUB_PATH_OTHER).Text.Equals(sRelPathOld, StringComparison.CurrentCultureIgnoreCase) Then
+                    lvi.SubItems(SUB_PATH_OTHER).Text = sRelPathNew
                 End If
             Next
         Catch ex As Exception
@@ -347,7 +346,7 @@ DeleteBackups:
                 lvi.ForeColor = oForecolor
             End If
             Try
-                lvi.SubItems(6).Text = sRelRef
+                lvi.SubItems(SUB_PATH_OTHER).Text = sRelRef
             Catch ex As Exception
                 MessExce("EqualItemsUpdate", ex)
             End Try
@@ -375,11 +374,9 @@ DeleteBackups:
                               Optional ByVal lvOther As ListView = Nothing)
         Dim arr As String(,) = Nothing
         Dim arrOther As String(,) = Nothing
-        Dim bDefaultCursor As Boolean = False       ' курсор не занят 
-
         ' The wait cursor is set and reset only when the cursor was the default, so an outer
         ' caller's wait cursor stays with that caller.
-        bDefaultCursor = Me.Cursor = Cursors.Default
+        Dim bDefaultCursor As Boolean = Me.Cursor = Cursors.Default       ' курсор не занят
         If bDefaultCursor = True Then
             Me.Cursor = Cursors.WaitCursor
             Me.Refresh()
@@ -445,10 +442,10 @@ DeleteBackups:
     End Sub
 
     Private Function FillingArray(ByVal sDir As String, ByRef arr As String(,)) As Long
-        Dim s As String = ""        'sDir
+        Dim sExt As String = ""        'расширение файла
         Dim i As Integer = 0        'счетчик объектов
-        Dim f As Integer = 0        'количество папок колонки
-        Dim k As Integer = 0        'количество файлов колонки
+        Dim iFoldsUB As Integer = 0        'верхняя граница списка папок
+        Dim iFilesUB As Integer = 0        'верхняя граница списка файлов
         Dim j As Integer = -1       'количество объектов в папке
         ' A bare drive such as "C:" becomes "C:\", so the root is listed rather than the drive's
         ' current folder.
@@ -459,58 +456,58 @@ DeleteBackups:
             MessExcl("FillingArray: " & vbCrLf & "Папка " & sDir & vbCrLf & ex.Message, MessageBoxButtons.OK)
             Return 0
         End Try
-        ReDim arr(12, 0)
+        ReDim arr(F_MAX, 0)
         mArrFiles = Directory.GetFiles(sDir)
-        f = mArrFolds.GetUpperBound(0)
-        k = mArrFiles.GetUpperBound(0)
+        iFoldsUB = mArrFolds.GetUpperBound(0)
+        iFilesUB = mArrFiles.GetUpperBound(0)
 
 
-        ' f and k are upper bounds (count - 1). With 2 folders and 3 files, f=1 and k=2, so
+        ' iFoldsUB and iFilesUB are upper bounds (count - 1). With 2 folders and 3 files, iFoldsUB=1 and iFilesUB=2, so
         ' j=1+2+1=4. Adding 1 for the ".." row gives 6 columns. An empty folder ends with j=0,
         ' holding only the ".." row.
         Select Case True
-            Case (f >= 0) And (k >= 0)    ' библиотека и файлы существуют
-                j = f + k + 1
-            Case f >= 0  ' только библиотека
-                j = f
-            Case k >= 0  ' только файлы
-                j = k
+            Case (iFoldsUB >= 0) And (iFilesUB >= 0)    ' библиотека и файлы существуют
+                j = iFoldsUB + iFilesUB + 1
+            Case iFoldsUB >= 0  ' только библиотека
+                j = iFoldsUB
+            Case iFilesUB >= 0  ' только файлы
+                j = iFilesUB
             Case Else
                 ' пустая папка
         End Select
         j += 1
 
-        ReDim arr(12, j)
+        ReDim arr(F_MAX, j)
         ' --------------------- записываем папку на уровень выше --------------------
 
-        arr(0, 0) = DIR_UP                                      ' добавляем строку ..UP--DIR--/
-        arr(1, 0) = ""
-        arr(2, 0) = FOLDER
-        arr(3, 0) = Directory.GetLastWriteTime(sDir).ToString               ' Дата изменения
-        arr(4, 0) = ""
-        arr(5, 0) = ""
-        arr(6, 0) = ""
-        arr(7, 0) = ICON_FLD_EXP
-        arr(9, 0) = sDir
+        arr(F_NAME, 0) = DIR_UP                                      ' добавляем строку ..UP--DIR--/
+        arr(F_EXTE, 0) = ""
+        arr(F_SIZE, 0) = FOLDER
+        arr(F_TIME, 0) = Directory.GetLastWriteTime(sDir).ToString               ' Дата изменения
+        arr(F_OPEN, 0) = ""
+        arr(F_PNUM, 0) = ""
+        arr(F_DESI, 0) = ""
+        arr(F_ICON, 0) = ICON_FLD_EXP
+        arr(F_PATH, 0) = sDir
         arr(F_USED, 0) = ""
-        arr(12, 0) = ""
+        arr(F_REFS, 0) = ""
 
         ' --------------------- записываем папки в массив ---------------------------
         Try
-            If f >= 0 Then
-                For j = 0 To f
+            If iFoldsUB >= 0 Then
+                For j = 0 To iFoldsUB
                     i += 1
-                    arr(0, i) = Path.GetFileName(mArrFolds(j))                  ' Имя папки
-                    arr(1, i) = ""                                              ' папки не имеют расширения
-                    arr(2, i) = FOLDER
-                    arr(3, i) = Directory.GetLastWriteTime(mArrFolds(j)).ToString     ' Дата изменения
-                    arr(4, i) = ""                                              ' У папки не бывает владельца
-                    arr(5, i) = ""                                              ' Свойство
-                    arr(6, i) = ""                                              ' для папок оно не нужно
-                    arr(7, i) = ICON_FLD_COLL                                   ' Имя иконки
-                    arr(9, i) = mArrFolds(j)
+                    arr(F_NAME, i) = Path.GetFileName(mArrFolds(j))                  ' Имя папки
+                    arr(F_EXTE, i) = ""                                              ' папки не имеют расширения
+                    arr(F_SIZE, i) = FOLDER
+                    arr(F_TIME, i) = Directory.GetLastWriteTime(mArrFolds(j)).ToString     ' Дата изменения
+                    arr(F_OPEN, i) = ""                                              ' У папки не бывает владельца
+                    arr(F_PNUM, i) = ""                                              ' Свойство
+                    arr(F_DESI, i) = ""                                              ' для папок оно не нужно
+                    arr(F_ICON, i) = ICON_FLD_COLL                                   ' Имя иконки
+                    arr(F_PATH, i) = mArrFolds(j)
                     arr(F_USED, i) = ""
-                    arr(12, i) = ""
+                    arr(F_REFS, i) = ""
                 Next
             End If
         Catch ex As Exception
@@ -519,8 +516,8 @@ DeleteBackups:
 
         ' --------------------- записываем файлы в массив ---------------------------
         Try
-            If k >= 0 Then
-                For j = 0 To k
+            If iFilesUB >= 0 Then
+                For j = 0 To iFilesUB
                     'j - очередной обрабатываемый файл
                     If mbShowOnlySWFiles = False OrElse _
                     (mArrFiles(j) Like "*?*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
@@ -528,27 +525,27 @@ DeleteBackups:
                         Not (mArrFiles(j) Like "*[\/]~$*.[sS][lL][dD][aApPdD][sSrR][tTmMwW]") Then
                             i += 1
 
-                            arr(0, i) = Path.GetFileNameWithoutExtension(mArrFiles(j))  ' Имя файла без расширения
-                            s = Path.GetExtension(mArrFiles(j))                         ' с точкой
-                            If s.Length > 0 Then s = s.Substring(1)                     ' без точки
-                            arr(1, i) = s
+                            arr(F_NAME, i) = Path.GetFileNameWithoutExtension(mArrFiles(j))  ' Имя файла без расширения
+                            sExt = Path.GetExtension(mArrFiles(j))                         ' с точкой
+                            If sExt.Length > 0 Then sExt = sExt.Substring(1)                     ' без точки
+                            arr(F_EXTE, i) = sExt
 
-                            arr(2, i) = FileSize(mArrFiles(j))                          ' Размер файла в байтах
-                            arr(3, i) = Directory.GetLastWriteTime(mArrFiles(j)).ToString     ' Дата изменения
-                            arr(4, i) = WhoOpenedFile(mArrFiles(j))
-                            arr(5, i) = PartNumberFromSwFiles(mArrFiles(j))
+                            arr(F_SIZE, i) = FileSize(mArrFiles(j))                          ' Размер файла в байтах
+                            arr(F_TIME, i) = Directory.GetLastWriteTime(mArrFiles(j)).ToString     ' Дата изменения
+                            arr(F_OPEN, i) = WhoOpenedFile(mArrFiles(j))
+                            arr(F_PNUM, i) = PartNumberFromSwFiles(mArrFiles(j))
 
                             If mbShowDesi Then
-                                arr(6, i) = GetDesignerFromFilesList(mArrFiles(j)) ' Разработчик
+                                arr(F_DESI, i) = GetDesignerFromFilesList(mArrFiles(j)) ' Разработчик
                             Else
-                                arr(6, i) = ""
+                                arr(F_DESI, i) = ""
                             End If
-                            arr(9, i) = mArrFiles(j)
-                            arr(7, i) = s                                      ' Тип файла
-                            arr(F_USED, i) = UsedOrUnused(arr(9, i))
-                            arr(12, i) = ReferOrNotRefer(arr(9, i))
+                            arr(F_PATH, i) = mArrFiles(j)
+                            arr(F_ICON, i) = sExt                                      ' Тип файла
+                            arr(F_USED, i) = UsedOrUnused(arr(F_PATH, i))
+                            arr(F_REFS, i) = ReferOrNotRefer(arr(F_PATH, i))
 
-                            AddIcon(arr(9, i), ilPanels)
+                            AddIcon(arr(F_PATH, i), ilPanels)
                         End If
                     End If
                 Next
@@ -558,7 +555,7 @@ DeleteBackups:
         End Try
 
         ' Shrinks to the columns actually filled, since filtered files leave the tail unused.
-        ReDim Preserve arr(12, i)
+        ReDim Preserve arr(F_MAX, i)
         ' Never assigned, so this returns 0 on every path; the results go out through arr.
         Return FillingArray
     End Function
@@ -606,7 +603,6 @@ DeleteBackups:
         Dim z As Integer = arr.GetUpperBound(1)
 
         Dim a(z) As ListViewItem
-        Dim ln As ListViewItem = Nothing
         Dim sSelectedName As String = ""
         Dim i As Integer
         Dim s As String
@@ -707,25 +703,25 @@ DeleteBackups:
 
     Private Sub FoldsFilesCount(ByVal lv As ListView)
         With LabelCount(lv)
-            Dim c1 As Integer = 0   ' количество папок
-            Dim c11 As Integer = 0  ' количество выбранных папок
-            Dim c2 As Integer = 0   ' количество файлов
-            Dim c22 As Integer = 0  ' количество выбранных файлов
+            Dim iFolds As Integer = 0   ' количество папок
+            Dim iFoldsSelected As Integer = 0  ' количество выбранных папок
+            Dim iFiles As Integer = 0   ' количество файлов
+            Dim iFilesSelected As Integer = 0  ' количество выбранных файлов
 
             For Each lvi As ListViewItem In lv.Items
                 If lvi.Text.Equals(DIR_UP) Then Continue For
                 ' Folders are told from files only by an empty extension column; the ".." row is
                 ' left out.
-                If lvi.SubItems(1).Text.Length = 0 Then
-                    c1 += 1
-                    If lvi.Selected Then c11 += 1
+                If lvi.SubItems(SUB_TYPE).Text.Length = 0 Then
+                    iFolds += 1
+                    If lvi.Selected Then iFoldsSelected += 1
                 Else
-                    c2 += 1
-                    If lvi.Selected Then c22 += 1
+                    iFiles += 1
+                    If lvi.Selected Then iFilesSelected += 1
                 End If
             Next
-            .Text = FOLDS_COLON & c11.ToString & S_FROM_S & c1.ToString & _
-            ", файлов: " & c22.ToString & S_FROM_S & c2.ToString
+            .Text = FOLDS_COLON & iFoldsSelected.ToString & S_FROM_S & iFolds.ToString & _
+            ", " & FILES_COLON & iFilesSelected.ToString & S_FROM_S & iFiles.ToString
         End With
         If lv.SelectedItems.Count > 0 Then
             With lv.SelectedItems(0)
