@@ -4,24 +4,7 @@ Imports RenneBex.modWorkWithFiles
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " CONSTANTS "
-
-
-    'Иконки
-
-#End Region
-
-#Region " VARIABLES "
-
-    'Искал, или не искал контейнеры
-
-#End Region
-
-#Region " CONTROLS "
-
-#End Region
-
-#Region " ENTRY NAME FROM FFN " '----------------------------------------
+#Region " SELECTED ITEM PATH " '----------------------------------------
 
     Private Function SelectedItemPath() As String
 
@@ -44,11 +27,11 @@ Partial Public Class frmMain
 
     Private Sub FillingListViewConsOrRefs(ByRef lv As ListView)
 
-        Dim firstEntryName As String = SelectedItemPath()
+        Dim sSelectedPath As String = SelectedItemPath()
 
-        If firstEntryName.Length = 0 Then Exit Sub
+        If sSelectedPath.Length = 0 Then Exit Sub
 
-        Dim isDirectory As Boolean = DirectoryExists(firstEntryName, False)
+        Dim isDirectory As Boolean = DirectoryExists(sSelectedPath, False)
         Dim isFile As Boolean = Not isDirectory
 
         If isDirectory Then
@@ -73,26 +56,26 @@ Partial Public Class frmMain
             Case isDirectory
                 ' The trailing separator keeps a folder from matching siblings that share its
                 ' prefix: "C:\A\" matches "C:\A\x.sldprt" but not "C:\AB\x.sldprt".
-                firstEntryName &= IO.Path.DirectorySeparatorChar
+                sSelectedPath &= IO.Path.DirectorySeparatorChar
             Case (isFile AndAlso chkConsWithFileName.Checked)
                 ' Matches an entry with the same file name in any folder; such rows are shown in
                 ' grey.
-                sFileMask = "*[\/]" & LikeLiteral(System.IO.Path.GetFileName(firstEntryName))
+                sFileMask = "*[\/]" & LikeLiteral(System.IO.Path.GetFileName(sSelectedPath))
         End Select
 
-        Dim iNote As Integer = 0
-        Dim iSubject As Integer = 1
+        Dim iMatchRow As Integer = 0
+        Dim iListRow As Integer = 1
         ' The upper bound of the second dimension, so the loop below visits every entry of
         ' gConRef.
-        Dim arrSize As Integer = gConRef.GetUpperBound(1)
+        Dim iLastCol As Integer = gConRef.GetUpperBound(1)
         ' Entries run along the last dimension because ReDim Preserve further down can only resize
         ' the last one.
-        Dim arrF(12, arrSize) As String
-        Dim sPath As String = ""
-        Dim sType As String = ""
-        Dim s As String = ""
-        Dim bShowExist As Boolean = True
-        Dim bShowMiss As Boolean = chkShowSldasm.Checked
+        Dim arrF(F_REFS, iLastCol) As String
+        Dim sHeaderText As String = ""
+        Dim sHeaderIcon As String = ""
+        Dim sEmptyText As String = ""
+        Dim bDistinct As Boolean = True
+        Dim bShowSldasm As Boolean = chkShowSldasm.Checked
         Dim bShowSldasmOLE As Boolean = chkShowSldasmOLE.Checked
         Dim bShowSldprtOLE As Boolean = chkShowSldprtOLE.Checked
         Dim bShowSldprtSldprt As Boolean = chkShowSldprtSldprt.Checked
@@ -104,54 +87,54 @@ Partial Public Class frmMain
         ' Containers search row 1 for the selected path and list row 0; references do the reverse.
         Select Case lv.Name
             Case LV_CONS
-                iNote = 1
-                iSubject = 0
-                sPath = CONS_S1
-                sType = ICON_USING
-                s = IIf(mbFindWasExec, CONS_NOT_FOUND, CONS_NOT_SEARCHING)
-                bShowExist = Not chkAllCons.Checked
+                iMatchRow = 1
+                iListRow = 0
+                sHeaderText = CONS_S1
+                sHeaderIcon = ICON_USING
+                sEmptyText = IIf(mbFindWasExec, CONS_NOT_FOUND, CONS_NOT_SEARCHING)
+                bDistinct = Not chkAllCons.Checked
             Case LV_REFS
-                iNote = 0
-                iSubject = 1
-                sPath = REFS_S1
-                sType = ICON_REFER
-                s = IIf(mbFindWasExec, REFS_NOT_FOUND, REFS_NOT_SEARCHING)
-                bShowExist = Not chkAllRefs.Checked
+                iMatchRow = 0
+                iListRow = 1
+                sHeaderText = REFS_S1
+                sHeaderIcon = ICON_REFER
+                sEmptyText = IIf(mbFindWasExec, REFS_NOT_FOUND, REFS_NOT_SEARCHING)
+                bDistinct = Not chkAllRefs.Checked
                 ' References are always matched by full path, never by file name alone.
                 sFileMask = ""
         End Select
 
-        Dim oVal As New System.Text.StringBuilder
+        Dim sbIconKey As New System.Text.StringBuilder
         Dim iRow As Integer = -1
         Dim arrS() As String
 
-        Dim iSldasm As Integer = 0
+        Dim iCandidates As Integer = 0
         Dim iContainer As Integer = 0
         Dim iRefMiss As Integer = 0
         Dim iRefExist As Integer = 0
 
         ' With no data loaded, the list gets a single placeholder item.
-        If gConRef.Length > 0 AndAlso gConRef(iNote, 0) IsNot Nothing Then
+        If gConRef.Length > 0 AndAlso gConRef(iMatchRow, 0) IsNot Nothing Then
 
-            ReDim arrS(arrSize)
+            ReDim arrS(iLastCol)
             Dim iArrS As Integer = -1
-            Dim bAdd As Boolean
-            Dim iExtType As Integer
+            Dim bMissing As Boolean
+            Dim iMatchPos As Integer
 
-            For i As Integer = 0 To arrSize
+            For i As Integer = 0 To iLastCol
 
                 Dim cvColFore As Color = Nothing
-                iExtType = -1
+                iMatchPos = -1
 
                 ' An entry that cannot be searched counts as a non-match.
                 Try
-                    iExtType = gConRef(iNote, i).IndexOf(firstEntryName, StringComparison.CurrentCultureIgnoreCase)
+                    iMatchPos = gConRef(iMatchRow, i).IndexOf(sSelectedPath, StringComparison.CurrentCultureIgnoreCase)
                 Catch ex As Exception
                 End Try
 
-                Select Case iExtType
+                Select Case iMatchPos
                     Case Is < 0
-                        If sFileMask.Length > 0 AndAlso gConRef(iNote, i) Like sFileMask Then
+                        If sFileMask.Length > 0 AndAlso gConRef(iMatchRow, i) Like sFileMask Then
                             cvColFore = System.Drawing.Color.FromKnownColor(KnownColor.GrayText)
                         Else
                             Continue For
@@ -162,45 +145,43 @@ Partial Public Class frmMain
 
                 ' With the "all" box unchecked, each listed path appears once; arrS records what
                 ' has been listed.
-                If bShowExist AndAlso Array.IndexOf(arrS, gConRef(iSubject, i)) >= 0 Then Continue For
+                If bDistinct AndAlso Array.IndexOf(arrS, gConRef(iListRow, i)) >= 0 Then Continue For
 
                 ' Row 3 holds "miss" when the reference is missing.
-                bAdd = gConRef(3, i).Equals("miss")
+                bMissing = gConRef(3, i).Equals("miss")
 
-                'Секция для отладки(--!)
-                oVal.Length = 0
+                sbIconKey.Length = 0
                 ' Drops the leading dot from the extension.
-                Dim sExt As String = System.IO.Path.GetExtension(gConRef(iSubject, i)).TrimStart("."c)
-                oVal.Append(sExt.ToLower)
+                Dim sExt As String = System.IO.Path.GetExtension(gConRef(iListRow, i)).TrimStart("."c)
+                sbIconKey.Append(sExt.ToLower)
                 ' The key built here, such as "sldprt" + "sldasm" = "sldprtsldasm" for a part
                 ' container holding an assembly, is both the icon key and the kind checked by the
                 ' filter boxes.
-                If iSubject = 1 Then
-                    If gConRef(iSubject, i) Like "*.[sS][lL][dD][aApP][sSrR][mMtT]" Then
-                        Dim sVal As String = IIf(gConRef(iNote, i) Like "*.[sS][lL][dD][pP][rR][tT]", "base", "")
-                        oVal.Append(sVal).Append(gConRef(2, i))
+                If iListRow = 1 Then
+                    If gConRef(iListRow, i) Like "*.[sS][lL][dD][aApP][sSrR][mMtT]" Then
+                        sbIconKey.Append(IIf(gConRef(iMatchRow, i) Like "*.[sS][lL][dD][pP][rR][tT]", "base", "")).Append(gConRef(2, i))
                     End If
-                    oVal.Append(gConRef(3, i))
-                ElseIf iSubject = 0 Then
+                    sbIconKey.Append(gConRef(3, i))
+                ElseIf iListRow = 0 Then
                     If gConRef(1, i) Like "*.[sS][lL][dD][aApP][sSrR][mMtT]" Then
-                        If gConRef(0, i) Like "*.[sS][lL][dD][pP][rR][tT]" Then oVal.Append(System.IO.Path.GetExtension(gConRef(1, i)).Substring(1).ToLower)
+                        If gConRef(0, i) Like "*.[sS][lL][dD][pP][rR][tT]" Then sbIconKey.Append(System.IO.Path.GetExtension(gConRef(1, i)).Substring(1).ToLower)
 
                     ElseIf Not gConRef(1, i) Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]" Then
                         ' A reference that is not an assembly, part or drawing gets the "ole"
                         ' suffix, as in "sldasmole".
-                        oVal.Append("ole")
+                        sbIconKey.Append("ole")
 
                     End If
 
-                    Select Case oVal.ToString
+                    Select Case sbIconKey.ToString
                         Case ICON_SLDASM
-                            If Not bShowMiss Then Continue For
+                            If Not bShowSldasm Then Continue For
                         Case ICON_SLDDRW
                             If Not bShowSlddrw Then Continue For
                         Case ICON_SLDPRT_SLDPRT
                             If Not bShowSldprtSldprt Then Continue For
                         Case ICON_SLDPRT_SLDASM
-                            If Not chkShowSldprtSldasm.Checked Then Continue For
+                            If Not bShowSldprtSldasm Then Continue For
                         Case ICON_SLDASM_OLE
                             If Not bShowSldasmOLE Then Continue For
                         Case ICON_SLDPRT_OLE
@@ -208,76 +189,71 @@ Partial Public Class frmMain
                     End Select
                 End If
 
-                If iSubject = 0 Then
+                If iListRow = 0 Then
                     ' Containers whose reference to the file is missing are not listed.
-                    If bAdd Then Continue For
-                ElseIf iSubject = 1 Then
+                    If bMissing Then Continue For
+                ElseIf iListRow = 1 Then
                     ' Counted before the filters below, so rows hidden only by a filter still
                     ' suppress the "not found" text.
-                    iSldasm += 1
-                    If bAdd Then 'Отсутствует
+                    iCandidates += 1
+                    If bMissing Then 'Отсутствует
                         iRefMiss += 1
                     Else 'Существует
                         iRefExist += 1
                     End If
-                    Dim bSolids As Boolean = gConRef(iSubject, i) Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
-                    Dim bFilesSw As Boolean = chkFilesSw.Checked And bSolids
-                    Dim bFilesNoSW As Boolean = chkFilesNoSW.Checked And Not bSolids
-                    Dim bShExist As Boolean = chkExistsRefs.Checked And Not bAdd
-                    Dim bShMiss As Boolean = chkMissingRefs.Checked And bAdd
+                    Dim bIsSwFile As Boolean = gConRef(iListRow, i) Like "*.[sS][lL][dD][aApPdD][sSrR][mMtTwW]"
+                    Dim bFilesSw As Boolean = chkFilesSw.Checked And bIsSwFile
+                    Dim bFilesNoSW As Boolean = chkFilesNoSW.Checked And Not bIsSwFile
+                    Dim bShExist As Boolean = chkExistsRefs.Checked And Not bMissing
+                    Dim bShMiss As Boolean = chkMissingRefs.Checked And bMissing
                     ' Unchecking both boxes of a pair hides every reference.
                     If Not (bFilesSw Or bFilesNoSW) Then Continue For
                     If Not (bShMiss Or bShExist) Then Continue For
                 End If
-                'Секция для отладки(++)
 
                 iRow += 1
 
-                'Секция для отладки(--!)
-                arrF(0, iRow) = RelativePath(gConRef(iSubject, i))
-                arrF(1, iRow) = sExt
+                arrF(F_NAME, iRow) = RelativePath(gConRef(iListRow, i))
+                arrF(F_EXTE, iRow) = sExt
                 ' Empty columns 2 and 3 send ListViewItemAdd into its container and reference
                 ' layout.
-                arrF(2, iRow) = ""
-                arrF(3, iRow) = ""
-                arrF(4, iRow) = WhoOpenedFile(gConRef(iSubject, i))
-                arrF(5, iRow) = PartNumberFromSwFiles(gConRef(iSubject, i))
-                arrF(6, iRow) = ""
-                arrF(7, iRow) = oVal.ToString
+                arrF(F_SIZE, iRow) = ""
+                arrF(F_TIME, iRow) = ""
+                arrF(F_OPEN, iRow) = WhoOpenedFile(gConRef(iListRow, i))
+                arrF(F_PNUM, iRow) = PartNumberFromSwFiles(gConRef(iListRow, i))
+                arrF(F_DESI, iRow) = ""
+                arrF(F_ICON, iRow) = sbIconKey.ToString
                 ' Color.ToString of a known color gives "Color [GrayText]", which ListViewItemAdd
                 ' compares against COLOR_GRAY_TEXT.
-                arrF(8, iRow) = cvColFore.ToString
-                arrF(9, iRow) = gConRef(iSubject, i)
+                arrF(F_COLR, iRow) = cvColFore.ToString
+                arrF(F_PATH, iRow) = gConRef(iListRow, i)
                 ' Column 6 shows the path at the other end of the link.
-                arrF(F_PATH_OTHER, iRow) = RelativePath(gConRef(iNote, i))
-                'Секция для отладки(++)
+                arrF(F_PATH_OTHER, iRow) = RelativePath(gConRef(iMatchRow, i))
 
-                If bShowExist Then
+                If bDistinct Then
                     iArrS += 1
                     ' arrS has one slot per entry, so it cannot overflow.
-                    arrS(iArrS) = gConRef(iSubject, i)
+                    arrS(iArrS) = gConRef(iListRow, i)
                 End If
             Next
 
         End If
 
-        'Секция для отладки(--!)
         If iRow > -1 Then
-            ReDim Preserve arrF(12, iRow)
+            ReDim Preserve arrF(F_MAX, iRow)
         Else
             iRow = 0
-            ReDim arrF(12, 0)
+            ReDim arrF(F_MAX, 0)
         End If
-        'Секция для отладки(++)
 
         Dim arrLV(iRow) As ListViewItem
         Dim rowLen As Integer = 0
 
-        If arrF(9, 0) Is Nothing Then
+        If arrF(F_PATH, 0) Is Nothing Then
             arrLV(0) = New ListViewItem
             ' The text only appears when no candidate rows existed at all; otherwise the single
             ' item stays blank.
-            If iSldasm = 0 Then arrLV(0).Text = s
+            If iCandidates = 0 Then arrLV(0).Text = sEmptyText
         Else
             For i As Integer = 0 To iRow
                 arrLV(i) = New ListViewItem
@@ -290,8 +266,8 @@ Partial Public Class frmMain
         With lv.Items
             .AddRange(arrLV)
             With lv.Columns(0)
-                .ImageKey = sType
-                .Text = sPath & "("
+                .ImageKey = sHeaderIcon
+                .Text = sHeaderText & "("
                 If lv Is lvCons AndAlso chkConsWithFileName.Checked Then
                     ' Header then reads as "Контейнеры (containers/rows)", for example "Контейнеры
                     ' (3/5)".
@@ -367,58 +343,57 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ListViewItemAdd(ByRef lvItem As ListViewItem, ilIcons As ImageList, ByRef arrF(,) As String, i As Integer)
 
-        'Секция для отладки(--!)
-        Dim errType As String = arrF(7, i)
+        Dim sIconKey As String = arrF(F_ICON, i)
         With lvItem
-            If arrF(2, i).Length > 0 Or arrF(3, i).Length > 0 Then
+            If arrF(F_SIZE, i).Length > 0 Or arrF(F_TIME, i).Length > 0 Then
                 ' Indexes up to 8 are used, so mColPanel needs at least eight entries.
                 .SubItems.AddRange(mColPanel)
-                .SubItems(1).Text = arrF(1, i)
-                .SubItems(4).Text = arrF(4, i)
-                If arrF(4, i).Length > 0 Then
+                .SubItems(SUB_TYPE).Text = arrF(F_EXTE, i)
+                .SubItems(SUB_OPEN).Text = arrF(F_OPEN, i)
+                If arrF(F_OPEN, i).Length > 0 Then
                     ' Files open by the current user show in dark magenta, by anyone else in
                     ' orange.
-                    If String.Compare(gsUser, arrF(4, i), True) = 0 Then
+                    If String.Compare(gsUser, arrF(F_OPEN, i), True) = 0 Then
                         .ForeColor = Color.FromKnownColor(KnownColor.DarkMagenta)
                     Else
                         .ForeColor = Color.FromKnownColor(KnownColor.Orange)
                     End If
                 End If
-                .SubItems(6).Text = arrF(F_USED, i)
-                .SubItems(7).Text = arrF(12, i)
-                .SubItems(8).Text = arrF(6, i)
+                .SubItems(SUB_USED).Text = arrF(F_USED, i)
+                .SubItems(SUB_REFS).Text = arrF(F_REFS, i)
+                .SubItems(SUB_DESI).Text = arrF(F_DESI, i)
             Else
                 ' Index 6 is used here, so mColConsRefs needs at least six entries.
                 .SubItems.AddRange(mColConsRefs)
-                If arrF(8, i).Equals(COLOR_GRAY_TEXT, StringComparison.CurrentCultureIgnoreCase) Then
+                If arrF(F_COLR, i).Equals(COLOR_GRAY_TEXT, StringComparison.CurrentCultureIgnoreCase) Then
                     .ForeColor = Color.FromKnownColor(KnownColor.GrayText)
                 Else
                     ' Reference rows carry "miss" in their icon key when the file is missing, and
                     ' are drawn red.
-                    .ForeColor = IIf(errType.IndexOf("miss") < 0, Color.FromKnownColor(KnownColor.WindowText), Color.Red)
+                    .ForeColor = IIf(sIconKey.IndexOf("miss") < 0, Color.FromKnownColor(KnownColor.WindowText), Color.Red)
                 End If
-                .SubItems(6).Text = arrF(F_PATH_OTHER, i)
+                .SubItems(SUB_PATH_OTHER).Text = arrF(F_PATH_OTHER, i)
             End If
 
         End With
 
         With lvItem
-            .SubItems(0).Text = arrF(0, i)
-            .SubItems(1).Tag = arrF(1, i)
-            .SubItems(2).Text = arrF(2, i)
-            .SubItems(3).Text = arrF(3, i)
-            .SubItems(4).Text = arrF(4, i)
-            .SubItems(5).Text = PartNumberForListView(arrF(9, i), arrF(1, i), arrF(5, i))
+            .SubItems(SUB_NAME).Text = arrF(F_NAME, i)
+            .SubItems(SUB_TYPE).Tag = arrF(F_EXTE, i)
+            .SubItems(SUB_SIZE).Text = arrF(F_SIZE, i)
+            .SubItems(SUB_DATE).Text = arrF(F_TIME, i)
+            .SubItems(SUB_OPEN).Text = arrF(F_OPEN, i)
+            .SubItems(SUB_PNUM).Text = PartNumberForListView(arrF(F_PATH, i), arrF(F_EXTE, i), arrF(F_PNUM, i))
 
-            .Name = arrF(9, i)
-            .ToolTipText = arrF(9, i)
+            .Name = arrF(F_PATH, i)
+            .ToolTipText = arrF(F_PATH, i)
 
-            AddIcon(arrF(9, i), ilIcons)
+            AddIcon(arrF(F_PATH, i), ilIcons)
 
             ' Icon keys with no image, such as unrecognized kinds, fall back to the no-extension
             ' icon.
-            If ilIcons.Images.ContainsKey(errType) Then
-                .ImageKey = errType
+            If ilIcons.Images.ContainsKey(sIconKey) Then
+                .ImageKey = sIconKey
             Else
                 .ImageKey = ICON_NO_EXT
             End If
@@ -535,7 +510,7 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region " VF FORM " '----------------------------------------------------
+#Region " INPUT ENTRY NAME " '----------------------------------------------------
 
     Private Function InputEntryName(sPrompt As String, oldName As String) As String
 
