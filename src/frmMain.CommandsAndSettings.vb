@@ -366,12 +366,12 @@ Partial Public Class frmMain
         Me.Refresh()
         For Each lviPanel As ListViewItem In lvL.Items
             With lviPanel
-                .SubItems(8).Text = IIf(mbShowDesi, GetDesignerFromFilesList(.Name), "")
+                .SubItems(SUB_DESI).Text = IIf(mbShowDesi, GetDesignerFromFilesList(.Name), "")
             End With
         Next
         For Each lviPanel As ListViewItem In lvR.Items
             With lviPanel
-                .SubItems(8).Text = IIf(mbShowDesi, GetDesignerFromFilesList(.Name), "")
+                .SubItems(SUB_DESI).Text = IIf(mbShowDesi, GetDesignerFromFilesList(.Name), "")
             End With
         Next
         Me.Cursor = Cursors.Default

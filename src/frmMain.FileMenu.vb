@@ -513,11 +513,11 @@ PathListsUpdate:
         ' The used or unused column is recomputed for every row, because the deleted file may have
         ' been the only user of some of them.
         For Each item In lvFocus.Items
-            item.SubItems(6).Text = UsedOrUnused(item.Name)
+            item.SubItems(SUB_USED).Text = UsedOrUnused(item.Name)
         Next
         If Not (lvOther Is Nothing) Then
             For Each item In lvOther.Items
-                item.SubItems(6).Text = UsedOrUnused(item.Name)
+                item.SubItems(SUB_USED).Text = UsedOrUnused(item.Name)
             Next
         End If
 
@@ -574,7 +574,7 @@ PathEndPoint:
 
         Dim sPnumNew As String
         ' The bullet marker is stripped, so the user edits only the bare part number.
-        Dim sPnumOld As String = lvFocus.FocusedItem.SubItems(5).Text.Replace("•", "")
+        Dim sPnumOld As String = lvFocus.FocusedItem.SubItems(SUB_PNUM).Text.Replace(BULLET, "")
 
         sPnumNew = InputBox(INPUT_PART_NUMBER, "Брагин Коммандер 2 " & gsAppVer, sPnumOld)
 
@@ -605,7 +605,7 @@ PathEndPoint:
         Dim ffnRefOld As String = lviRef.Name
         Dim sExt As String = Path.GetExtension(ffnRefOld)
         Dim ffnRefNew As String
-        Dim sContRelPath As String = lviRef.SubItems(6).Text
+        Dim sContRelPath As String = lviRef.SubItems(SUB_PATH_OTHER).Text
         ' The two parts are joined without a separator, so the column 6 text must start with one.
         Dim ffnCont As String = gsProjectsPath & sContRelPath
 
@@ -678,14 +678,14 @@ PathEndPoint:
         ' The new target now has at least one user, so only a NOT_USED mark is switched; other
         ' texts are kept.
         If Not ArrayIsEmpty(lvis) Then
-            With lvis(0).SubItems(6)
+            With lvis(0).SubItems(SUB_USED)
                 If .Text.Equals(NOT_USED) Then .Text = IS_USED
             End With
         End If
 
         lvis = lvR.Items.Find(ffnRefNew, False)
         If Not ArrayIsEmpty(lvis) Then
-            With lvis(0).SubItems(6)
+            With lvis(0).SubItems(SUB_USED)
                 If .Text.Equals(NOT_USED) Then .Text = IS_USED
             End With
         End If
@@ -696,7 +696,7 @@ PathEndPoint:
         ' Only rows whose container column matches the edited file are updated, because the same
         ' reference can appear under several containers.
         For Each lvi In lvis
-            If lvi.SubItems(6).Text.Equals(sContRelPath, StringComparison.CurrentCultureIgnoreCase) Then
+            If lvi.SubItems(SUB_PATH_OTHER).Text.Equals(sContRelPath, StringComparison.CurrentCultureIgnoreCase) Then
                 If chkExistsRefs.Checked Then
 
                     sImageKeySuffix = CStr(IIf(ffnCont Like "*.[sS][lL][dD][pP][rR][tT]", "base", ""))
@@ -708,7 +708,7 @@ PathEndPoint:
                         ' a part container gives "sldasmbase".
                         .ImageKey = Path.GetExtension(ffnRefNew).TrimStart("."c) & sImageKeySuffix
                         .Name = ffnRefNew
-                        .SubItems(5).Text = PartNumberForListView(ffnRefNew, CStr(.SubItems(1).Tag), sRefPnum)
+                        .SubItems(SUB_PNUM).Text = PartNumberForListView(ffnRefNew, CStr(.SubItems(SUB_TYPE).Tag), sRefPnum)
                         .Text = RelativePath(ffnRefNew)
                     End With
                 Else
@@ -756,7 +756,7 @@ PathEndPoint:
                 Continue For
             End If
 
-            ffnCont = gsProjectsPath & lvi.SubItems(6).Text
+            ffnCont = gsProjectsPath & lvi.SubItems(SUB_PATH_OTHER).Text
             sContDateSizePath = DateSizePath(ffnCont)
 
             Refresh()
@@ -819,7 +819,7 @@ PathEndPoint:
         If lv Is lvL Or lv Is lvR Then
             Dim itm As ListViewItem
             For Each itm In lv.Items
-                Dim sTmp As String = itm.SubItems(1).Text.ToLower
+                Dim sTmp As String = itm.SubItems(SUB_TYPE).Text.ToLower
                 ' Panel rows are matched on the icon column text.
                 If sTmp = ICON_SLDASM Then
                     itm.Selected = bAssm

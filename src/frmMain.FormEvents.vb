@@ -4,8 +4,6 @@ Imports System.Threading
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Упрощение правки файлов"
-
     Private Function IsLoadingOrHidden() As Boolean
         ' True while loading or while the form is hidden, so Move and Resize do not save the
         ' window position in those states.
@@ -287,7 +285,5 @@ Partial Public Class frmMain
                 Return Me.Left.ToString & "," & Me.Top.ToString & "," & Me.Width.ToString & "," & Me.Height.ToString
         End Select
     End Function
-
-#End Region
 
 End Class

@@ -630,15 +630,15 @@ Partial Public Class frmMain
             sFFN = .Name
             ' Column 5 holds the part number; bullet marks are stripped before it is compared with
             ' the one derived from the file name.
-            sPNum = .SubItems(5).Text.Replace("•", "")
-            sUsingFFN = .SubItems(6).Text
+            sPNum = .SubItems(SUB_PNUM).Text.Replace(BULLET, "")
+            sUsingFFN = .SubItems(SUB_PATH_OTHER).Text
             ' A value without ":" is treated as relative and joined to gsProjectsPath by plain
             ' concatenation, with no separator inserted.
             sUsingFFN = IIf(sUsingFFN.IndexOf(":") < 0, gsProjectsPath & sUsingFFN, sUsingFFN)
 
             ' Column 6 is read twice: once as the using file path and once as the state text
             ' compared with NOT_USED and IS_USED.
-            sState = .SubItems(6).Text
+            sState = .SubItems(SUB_USED).Text
             bNotUsed = (sState.Equals(NOT_USED) Or sState.Length = 0)
 
 

@@ -304,9 +304,9 @@ Partial Public Class frmMain
         For Each lvI In lv.Items
             With lvI
                 If .Name.Equals(ffn, StringComparison.CurrentCultureIgnoreCase) Then
-                    .SubItems(5).Text = PartNumberForListView(ffn, CStr(.SubItems(1).Tag), sNewPnum)
-                    .SubItems(2).Text = sSize
-                    .SubItems(3).Text = sDate
+                    .SubItems(SUB_PNUM).Text = PartNumberForListView(ffn, CStr(.SubItems(SUB_TYPE).Tag), sNewPnum)
+                    .SubItems(SUB_SIZE).Text = sSize
+                    .SubItems(SUB_DATE).Text = sDate
                 End If
             End With
         Next
@@ -334,7 +334,7 @@ Partial Public Class frmMain
 
 
     Private Function FileNameFromPartNumber(ByVal lv As ListView) As String
-        Dim sPN As String = lv.SelectedItems(0).SubItems(5).Text.Replace("•", "")
+        Dim sPN As String = lv.SelectedItems(0).SubItems(SUB_PNUM).Text.Replace(BULLET, "")
         Dim sFFN As String = lv.SelectedItems(0).Name
         ' The reverse of PartNumberByFullFileName: " becomes '', / becomes ULINE2, and other
         ' characters not allowed in file names become "_". The result has no extension.
@@ -491,7 +491,7 @@ Partial Public Class frmMain
         With oLI
             ' SubItems(1).Tag holds the extension without its dot, which is added back below
             ' before building the target name.
-            sOldName = .Text.Trim : ffnSource = .Name : sExt = CStr(.SubItems(1).Tag)
+            sOldName = .Text.Trim : ffnSource = .Name : sExt = CStr(.SubItems(SUB_TYPE).Tag)
         End With
 
         Select Case True

@@ -4,9 +4,6 @@ Imports RenneBex.modWorkWithFiles
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Constants for writing settings in the Registry
-
-
     Private Sub GetSettingReg()
         'if program is running as part of development system, then using a special folder DATA of development system
         'In development system, DATA folder should be near by folder 'РАЗРАБОТКА'
@@ -75,7 +72,7 @@ Partial Public Class frmMain
         ' The result is sized for the worst case, where every file matches, and trimmed below;
         ' mArrSwFiles must already hold at least one entry.
         Dim arr(mArrSwFiles.GetUpperBound(0)) As String
-        Dim i As Integer = -1
+        Dim i As Integer = MINUS_1
         ' Both the mask and the file name are upper-cased so the Like match ignores case; the mask
         ' may use the Like wildcards *, ? and #.
         Dim sMask As String = sFindMask.ToUpper

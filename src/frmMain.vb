@@ -173,7 +173,7 @@ Partial Public Class frmMain
     ''' F_MAX equals the highest index, F_REFS. In Visual Basic an array declared with upper bound
     ''' F_MAX has 13 elements, 0 to 12, so a field added after F_REFS needs F_MAX raised with it.
     ''' </summary>
-    Private Const F_MAX As Integer = 12
+    Private Const F_MAX As Integer = F_REFS
     '------------------------------ Элементы для Листингов ---------------------------------
     Private Const FOLDS_COLON As String = "Папок: "
     ''' <summary>
