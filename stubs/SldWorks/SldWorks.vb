@@ -49,7 +49,7 @@ Namespace SldWorks
         Public Function ReplaceReferencedDocument(ReferencingDocument As String, ReferencedDocument As String, NewReference As String) As Boolean
             Dim sText As String = ReadDocText(ReferencingDocument)
             Dim sNewLine As String = If(sText.Contains(vbCrLf), vbCrLf, vbLf)
-            Dim sLines() As String = sText.Replace(vbCrLf, vbLf).Split(CChar(vbLf))
+            Dim sLines() As String = sText.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
             Dim bFound As Boolean = False
             For i As Integer = 0 To sLines.Length - 1
                 If String.Compare(sLines(i).Trim(), ReferencedDocument, True) = 0 Then
@@ -68,7 +68,7 @@ Namespace SldWorks
 
         Public Function GetDocuments() As Object
             If moDocs.Count = 0 Then Return Nothing
-            Return moDocs.ConvertAll(Function(o) CObj(o)).ToArray()
+            Return moDocs.ToArray()
         End Function
 
         Public Function CloseAllDocuments(IncludeUnsaved As Boolean) As Boolean
@@ -118,7 +118,7 @@ Namespace SldWorks
 
         Friend Shared Function ReferencesOf(sText As String) As List(Of String)
             Dim oRefs As New List(Of String)
-            For Each sLine As String In sText.Split(New Char() {CChar(vbCr), CChar(vbLf)})
+            For Each sLine As String In sText.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
                 sLine = sLine.Trim()
                 If sLine.Length > 0 AndAlso Not sLine.StartsWith("@") Then oRefs.Add(sLine)
             Next
@@ -151,7 +151,7 @@ Namespace SldWorks
             End Try
             moNames.Clear()
             moValues.Clear()
-            For Each sLine As String In sText.Split(New Char() {CChar(vbCr), CChar(vbLf)})
+            For Each sLine As String In sText.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
                 Dim iEq As Integer = sLine.IndexOf("="c)
                 If sLine.StartsWith("@") AndAlso iEq > 1 Then
                     moNames.Add(sLine.Substring(1, iEq - 1).Trim())
