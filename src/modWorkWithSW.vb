@@ -69,7 +69,6 @@ Module modWorkWithSW
 
         Dim sVersion As String = ""
         Dim sRevision As String = ""
-        Dim sLastChange As String = ""
 
         ' Cleared first so a failed attach cannot leave an earlier instance in goSW.
         goSW = Nothing
@@ -96,8 +95,7 @@ Module modWorkWithSW
         goSW.GetBuildNumbers2(sSwBaseVersion, sVersion, sRevision)
         goSW.Visible = True
 
-        Dim sCurLang As String = goSW.GetCurrentLanguage
-        mbRus = InStr(sCurLang, RUSSIAN) > 0
+        mbRus = InStr(goSW.GetCurrentLanguage, RUSSIAN) > 0
 
     End Function
 
